@@ -1,0 +1,52 @@
+Partial Public Class frmCondImportSet
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents Panel4 As System.Windows.Forms.Panel
+    Friend WithEvents Panel5 As System.Windows.Forms.Panel
+    Friend WithEvents Panel6 As System.Windows.Forms.Panel
+    Public WithEvents cmdRemove As System.Windows.Forms.Button
+    Public WithEvents LblActionTitle As System.Windows.Forms.Label
+    Public WithEvents LblRuleTitle As System.Windows.Forms.Label
+    Public WithEvents Panel1 As System.Windows.Forms.Panel
+    Public WithEvents OptNoFileTypeFilter As System.Windows.Forms.RadioButton
+    Public WithEvents OptFileTypeFilter As System.Windows.Forms.RadioButton
+    Public WithEvents OptNoMetadataFilter As System.Windows.Forms.RadioButton
+    Public WithEvents OptMetadataFilter As System.Windows.Forms.RadioButton
+    Public WithEvents LblWeeklyWeeksOn As System.Windows.Forms.Label
+    Public WithEvents LblWeeklyEvery As System.Windows.Forms.Label
+    Public WithEvents fraIdle As System.Windows.Forms.GroupBox
+    Public WithEvents LblIdle As System.Windows.Forms.Label
+    Public WithEvents LblIdleMin As System.Windows.Forms.Label
+    Public WithEvents fraOnce As System.Windows.Forms.GroupBox
+    Public WithEvents LblOnceRunOn As System.Windows.Forms.Label
+    Public WithEvents fraDaily As System.Windows.Forms.GroupBox
+    Public WithEvents LblDailyEvery As System.Windows.Forms.Label
+    Public WithEvents fraMonthly As System.Windows.Forms.GroupBox
+    Public WithEvents LblMonthlyTheOfMonth As System.Windows.Forms.Label
+    Public WithEvents LblMonthlyDayOfMonth As System.Windows.Forms.Label
+    Public WithEvents fraWeekly As System.Windows.Forms.GroupBox
+    Friend WithEvents pnlOptions As System.Windows.Forms.Panel
+    Public WithEvents ChkRootFolder As System.Windows.Forms.CheckBox
+    Public WithEvents OptVersion As System.Windows.Forms.RadioButton
+    Public WithEvents OptTopFiles As System.Windows.Forms.RadioButton
+    Public WithEvents OptAll As System.Windows.Forms.RadioButton
+    Friend WithEvents txtSourceDirect As System.Windows.Forms.TextBox
+    Public WithEvents cmdAddDirect As System.Windows.Forms.Button
+    Public WithEvents Panel2 As System.Windows.Forms.Panel
+    Public WithEvents Label10 As System.Windows.Forms.Label
+    Public WithEvents Label22 As System.Windows.Forms.Label
+    Public WithEvents GroupBox4 As System.Windows.Forms.GroupBox
+    Public WithEvents Label23 As System.Windows.Forms.Label
+    Public WithEvents GroupBox5 As System.Windows.Forms.GroupBox
+    Public WithEvents Label24 As System.Windows.Forms.Label
+    Public WithEvents cmdSource As System.Windows.Forms.Button
+    Public WithEvents ChkEnabled As System.Windows.Forms.CheckBox
+    Public WithEvents optOtherAsIs As System.Windows.Forms.RadioButton
+    Public WithEvents optSameUserCancelCO As System.Windows.Forms.RadioButton
+    Public WithEvents lblRest As System.Windows.Forms.Label
+    Public WithEvents dtpStartTime As System.Windows.Forms.DateTimePicker
+    Public WithEvents Label16 As System.Windows.Forms.Label
+    Public WithEvents Label19 As System.Windows.Forms.Label
+    Public WithEvents optYes As System.Windows.Forms.RadioButton
+    Public WithEvents optNo As System.Windows.Forms.RadioButton
+End Class
