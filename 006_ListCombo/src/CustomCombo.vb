@@ -113,6 +113,16 @@ LocalError:
 		Me.Height = 22
 		imgUp.Visible = True
 	End Sub
+	Private Sub CustomCombo_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+		' As in a combo box: F4 opens or closes the list, Down opens it and Up closes it.
+		If e.KeyCode = Keys.F4 Then
+			If lstDown.Visible Then imgDown_Click(imgDown, New System.EventArgs()) Else imgUp_Click(imgUp, New System.EventArgs())
+		ElseIf e.KeyCode = Keys.Down And Not lstDown.Visible Then
+			imgUp_Click(imgUp, New System.EventArgs())
+		ElseIf e.KeyCode = Keys.Up And lstDown.Visible Then
+			imgDown_Click(imgDown, New System.EventArgs())
+		End If
+	End Sub
 	Private Sub Log_Error(ByVal strText As String)
 		' Errors here are swallowed, so logging never raises into the caller.
 		On Error Resume Next

@@ -1,0 +1,19 @@
+#!/bin/bash
+# Builds the parts and the tests into bin/ and runs the tests under Mono (inside Xvfb for the forms).
+# The last line is the runner's totals: "N passed, N failed".
+set -o pipefail
+cd "$(dirname "$0")/.."
+dotnet build tests/DocKIT.Tests/DocKIT.Tests.vbproj -nologo -v q || exit 1
+runner="$(dotnet nuget locals global-packages -l | sed 's/^global-packages: //')xunit.runner.console/2.9.3/tools/net48/xunit.console.exe"
+export MONO_IOMAP=all
+cd bin
+xvfb-run -a -s "-screen 0 1280x1024x24" mono "$runner" DocKIT.Tests.dll -parallel none -noappdomain > ../tests/last-run.log 2>&1
+rc=$?
+cat ../tests/last-run.log
+totals=$(grep -E "=== TEST EXECUTION SUMMARY ===" -A3 ../tests/last-run.log | grep -E "Total: " | tail -1)
+total=$(echo "$totals" | sed -E 's/.*Total: ([0-9]+).*/\1/')
+failed=$(echo "$totals" | sed -E 's/.*Failed: ([0-9]+).*/\1/')
+skipped=$(echo "$totals" | sed -E 's/.*Skipped: ([0-9]+).*/\1/')
+[ -z "$total" ] && { echo "0 passed, 1 failed"; exit 1; }
+echo "$((total - failed - skipped)) passed, $failed failed"
+[ "$rc" -eq 0 ] && [ "$failed" -eq 0 ]
