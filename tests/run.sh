@@ -7,6 +7,12 @@ dotnet build tests/DocKIT.Tests/DocKIT.Tests.vbproj -nologo -v q || exit 1
 runner="$(dotnet nuget locals global-packages -l | sed 's/^global-packages: //')xunit.runner.console/2.9.3/tools/net48/xunit.console.exe"
 export MONO_IOMAP=all
 cd bin
+# The SharePoint stand-in server, on a store of its own for this run.
+export DOCKIT_SP_STORE="$(mktemp -d)/SharePointStore" DOCKIT_SP_PORT=8091
+mono SharePointServer.exe > ../tests/sp-server.log 2>&1 &
+server=$!
+trap 'kill $server 2>/dev/null' EXIT
+for i in $(seq 1 30); do [ -f "$DOCKIT_SP_STORE/store.xml" ] && break; sleep 1; done
 xvfb-run -a -s "-screen 0 1280x1024x24" mono "$runner" DocKIT.Tests.dll -parallel none -noappdomain > ../tests/last-run.log 2>&1
 rc=$?
 cat ../tests/last-run.log
