@@ -196,6 +196,7 @@ Friend Class FPRPCDocument
             ResponseStream = Response.GetResponseStream()
             objStreamReader = New StreamReader(ResponseStream)
             responseStr = objStreamReader.ReadToEnd()
+            Response.Close()
 
             ' A response without "msg=" counts as success; any msg value is returned as an
             ' HTML-formatted error.
@@ -274,6 +275,7 @@ Friend Class FPRPCDocument
             objStreamReader = New StreamReader(ResponseStream)
             Dim responseStr As String
             responseStr = objStreamReader.ReadToEnd()
+            Response.Close()
 
             Return responseStr
         Catch ex As Exception

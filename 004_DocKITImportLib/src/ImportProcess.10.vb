@@ -234,7 +234,7 @@ ErrHandler:
 
         'Ensure that the file can be uploaded
         Dim DspExt As String
-        If Not CanUpload(AStrSrcFile, AStrDestFile, BlnOverWrite, DspExt) Then Exit Sub
+        If Not CanUpload(AStrSrcFile, AStrDestFile, ABlnOverWrite, DspExt) Then Exit Sub
 
         'Create a reference to the file that is being uploaded
         Dim UpFile As New FPRPCDocument(AStrDestFile)
@@ -414,4 +414,116 @@ ErrHandler:
         LogStatus(AStrSrcFile, AStrDestFile, DspExt, "Files", GetSizeWithUnits(FileLength, False))
         GC.Collect()
     End Sub
+
+    'Returns True when the file passes the conditional-import rules: the file-type filter, the created and
+    'modified date rules (joined by And/Or) and the metadata condition. A file left out is logged as ignored.
+    Private Function IsConditionsSatisfied(ByVal AStrSrcFile As String, ByVal AStrDestFile As String) As Boolean
+        If Not Bln_ConditionApplied And Not Bln_MDataConditionApplied Then Return True
+        Dim LBlnOk As Boolean = True
+        Try
+            If Str_FileTypes <> "" Then
+                Dim LBlnFound As Boolean = (Str_FileTypes = "All Files") Or InStr("," & UCase(Str_FileTypes) & ",", "," & UCase(Mid(Path.GetExtension(AStrSrcFile), 2)) & ",") > 0
+                LBlnOk = (LBlnFound = BlnIncludeSelectedFileTypes)
+            End If
+
+            If LBlnOk And (blnCreatedDateRule Or blnModifiedDateRule) Then
+                Dim LDtCreated As DateTime = File.GetCreationTime(AStrSrcFile)
+                Dim LDtModified As DateTime = File.GetLastWriteTime(AStrSrcFile)
+                Dim LBlnCreated, LBlnModified As Boolean
+                If blnCreatedDateLastImport Or blnModifiedDateLastImport Then
+                    'Times recorded by UpdateFileTimes at the last import of this task; no row means never imported
+                    Dim LObjCn As Object = OpenConnection(Str_DbPath & "\Scheduler.src")
+                    Dim LObjRs As Object = CreateObject("ADODB.Recordset")
+                    Dim LObjCmd As Object = CreateObject("ADODB.Command")
+                    LObjCmd.ActiveConnection = LObjCn
+                    LObjCmd.CommandText = "select * from tblSchBackUp where Sch_TaskName=? and Bp_FileName=?"
+                    LObjCmd.Parameters.Append(LObjCmd.CreateParameter("T", 202, 1, Math.Max(Len(Str_TaskName), 1), Str_TaskName))
+                    LObjCmd.Parameters.Append(LObjCmd.CreateParameter("F", 202, 1, Math.Max(Len(AStrSrcFile), 1), AStrSrcFile))
+                    LObjRs.Open(LObjCmd, Type.Missing, 0, 1)
+                    If LObjRs.Eof Then
+                        LBlnCreated = blnCreatedDateLastImport
+                        LBlnModified = blnModifiedDateLastImport
+                    Else
+                        LBlnCreated = blnCreatedDateLastImport AndAlso (IsDBNull(LObjRs("Bp_CreatedDate").Value) OrElse Format(CDate(LObjRs("Bp_CreatedDate").Value), "yyyyMMddHHmmss") <> Format(LDtCreated, "yyyyMMddHHmmss"))
+                        LBlnModified = blnModifiedDateLastImport AndAlso (IsDBNull(LObjRs("Bp_LMD").Value) OrElse Format(CDate(LObjRs("Bp_LMD").Value), "yyyyMMddHHmmss") <> Format(LDtModified, "yyyyMMddHHmmss"))
+                    End If
+                    LObjRs.Close()
+                    LObjCn.Close()
+                End If
+                If blnCreatedDateSince AndAlso LDtCreated.Date >= dtCreatedDateSince.Date Then LBlnCreated = True
+                If blnCreatedDateRange AndAlso LDtCreated.Date >= dtCreatedDateRangeMin.Date AndAlso LDtCreated.Date <= dtCreatedDateRangeMax.Date Then LBlnCreated = True
+                If blnModifiedDateLastWeek AndAlso LDtModified >= Today.AddDays(-7) Then LBlnModified = True
+                If blnModifiedDateLastMonth AndAlso LDtModified >= Today.AddMonths(-1) Then LBlnModified = True
+                If blnModifiedDateRange AndAlso LDtModified.Date >= dtModifiedDateRangeMin.Date AndAlso LDtModified.Date <= dtModifiedDateRangeMax.Date Then LBlnModified = True
+
+                If blnCreatedDateRule And blnModifiedDateRule Then
+                    LBlnOk = IIf(blnIsAnd, LBlnCreated And LBlnModified, LBlnCreated Or LBlnModified)
+                Else
+                    LBlnOk = IIf(blnCreatedDateRule, LBlnCreated, LBlnModified)
+                End If
+            End If
+
+            If LBlnOk And Bln_MDataConditionApplied Then
+                Dim LObjRs As Object = CreateObject("ADODB.Recordset")
+                Dim LObjCmd As Object = CreateObject("ADODB.Command")
+                LObjCmd.ActiveConnection = objDbConn
+                LObjCmd.CommandText = "select F1 from META_DATA where F1=? and (" & Str_MDataConditionsForQuery & ")"
+                LObjCmd.Parameters.Append(LObjCmd.CreateParameter("F1", 202, 1, Math.Max(Len(AStrSrcFile), 1), AStrSrcFile))
+                LObjRs.Open(LObjCmd, Type.Missing, 0, 1)
+                LBlnOk = Not LObjRs.Eof
+                LObjRs.Close()
+            End If
+        Catch ex As Exception
+            LBlnOk = False
+            Log_Error(Name, System.Reflection.MethodBase.GetCurrentMethod.Name(), "Conditions", Err.Number, ex.Message, AStrSrcFile)
+        End Try
+
+        If Not LBlnOk Then LogStatus(AStrSrcFile, AStrDestFile, "<Font Class='Error'>Ignored: Does not satisfy specified condition.</Font>", "Files", " ")
+        Return LBlnOk
+    End Function
+
+    'Records the file's created and last modified times for this task in tblSchBackUp of Scheduler.src,
+    'where the "changed from the last import" rules read them.
+    Private Sub UpdateFileTimes(ByVal AStrSrcFile As String)
+        Try
+            Dim LObjCn As Object = OpenConnection(Str_DbPath & "\Scheduler.src")
+            Dim LObjRs As Object = CreateObject("ADODB.Recordset")
+            Dim LObjCmd As Object = CreateObject("ADODB.Command")
+            LObjCmd.ActiveConnection = LObjCn
+            LObjCmd.CommandText = "select * from tblSchBackUp where Sch_TaskName=? and Bp_FileName=?"
+            LObjCmd.Parameters.Append(LObjCmd.CreateParameter("T", 202, 1, Math.Max(Len(Str_TaskName), 1), Str_TaskName))
+            LObjCmd.Parameters.Append(LObjCmd.CreateParameter("F", 202, 1, Math.Max(Len(AStrSrcFile), 1), AStrSrcFile))
+            LObjRs.Open(LObjCmd, Type.Missing, 2, 3)
+            If LObjRs.Eof Then
+                LObjRs.AddNew()
+                LObjRs("Sch_TaskName").Value = Str_TaskName
+                LObjRs("Bp_FileName").Value = AStrSrcFile
+            End If
+            LObjRs("Bp_LMD").Value = File.GetLastWriteTime(AStrSrcFile)
+            LObjRs("Bp_CreatedDate").Value = File.GetCreationTime(AStrSrcFile)
+            LObjRs.Update()
+            LObjRs.Close()
+            LObjCn.Close()
+        Catch ex As Exception
+            Log_Error(Name, System.Reflection.MethodBase.GetCurrentMethod.Name(), "tblSchBackUp", Err.Number, ex.Message, AStrSrcFile)
+        End Try
+    End Sub
+
+    'Counts the file against the evaluation limit as CreateFolder does; True when Int_MaxCount is reached.
+    Private Function IsLimitReached() As Boolean
+        If Not Bln_IsFullVersion Then
+            intItemsUploaded += 1
+            If intItemsUploaded >= Int_MaxCount Then blnContinue = False
+        End If
+        Return Not blnContinue
+    End Function
+
+    'Returns the field of the list whose title is AStrTitle, or Nothing.
+    Private Function GetField(ByVal ASPList As SPList, ByVal AStrTitle As String) As SPField
+        Dim LSPFld As SPField
+        For Each LSPFld In ASPList.Fields
+            If IsSame(LSPFld.Title, Trim(AStrTitle)) Then Return LSPFld
+        Next
+        Return Nothing
+    End Function
 End Class

@@ -323,9 +323,9 @@ ErrHandler:
             Exit Sub
         End If
         If ABlnCreateFolder Then
-            ' The folder name is the text after the last backslash, so "C:\Docs\Reports"
+            ' The folder name is the text after the last path separator, so "C:\Docs\Reports"
             ' creates "Reports" under AStrDest.
-            AStrDest = AStrDest & "/" & GetUploadFolderName(Mid(AStrSrc, InStrRev(AStrSrc, "\") + 1))
+            AStrDest = AStrDest & "/" & GetUploadFolderName(Path.GetFileName(AStrSrc))
             ' When the folder cannot be created, its files and all its subfolders are skipped.
             If CreateFolder(AStrSrc, AStrDest) = False Then Exit Sub
         End If
@@ -352,7 +352,7 @@ ErrHandler:
             ' Each file starts from the overwrite setting. The local copy, not the setting
             ' itself, is handed to the name lookup and the upload.
             blnOwrt = BlnOverWrite
-            strSource = GetUploadFileName(Mid(strFile, InStrRev(strFile, "\") + 1), blnOwrt)
+            strSource = GetUploadFileName(Path.GetFileName(strFile), blnOwrt)
             strFileName = AStrDest & "/" & strSource
             SetTask(strFile, strFileName)
             UploadFile(strFile, strFileName, blnOwrt)

@@ -15,6 +15,24 @@ Partial Public Class ImportProcess
 #End Region
 #Region "Utilities"
     ''' <summary>
+    ''' Joins the lines of a stored condition into one line, each followed by a space ("" gives "").
+    ''' </summary>
+    Private Function GetActualCondition(ByVal AStrCondition As String) As String
+        If AStrCondition = "" Then Return ""
+        Dim strCondition As String = ""
+        Dim strList() As String = Split(AStrCondition, vbNewLine)
+        For lngCnt As Integer = 0 To UBound(strList)
+            strCondition = strCondition & strList(lngCnt) & " "
+        Next
+        Return strCondition
+    End Function
+    ''' <summary>
+    ''' Escapes the Jet LIKE wildcards, so "a_b" matches only itself: [ becomes [[], % becomes [%], _ becomes [_].
+    ''' </summary>
+    Private Function PrepareForLike(ByVal AStrText As String) As String
+        Return Replace(Replace(Replace(AStrText, "[", "[[]"), "%", "[%]"), "_", "[_]")
+    End Function
+    ''' <summary>
     ''' Gets the modified file name for import. maps character based on import settings.
     ''' </summary>
     ''' <param name="AStrFileName">original file name as in disk</param>

@@ -169,7 +169,7 @@ ErrHand:
         Dim objSchConn
         If Not (Bln_IsSchExe) Then Exit Sub
         objSchConn = CreateObject("ADODB.Connection")
-        objSchConn.Open("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & Mid(System.Reflection.Assembly.GetExecutingAssembly.Location.ToString, 1, System.Reflection.Assembly.GetExecutingAssembly.Location.ToString.LastIndexOf("\")) & "\Scheduler.src")
+        objSchConn.Open("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly.Location) & "\Scheduler.src")
 
         With frmImporting.DefInstance
             If .lblStatus.Text = _COMPLETED_ Or .lblStatus.Text = _CANCELLED_ Then

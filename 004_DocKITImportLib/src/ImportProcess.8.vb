@@ -100,17 +100,16 @@ Partial Public Class ImportProcess
                 If File.Exists(StrSource) Then
                     ' UploadFile receives this local copy, not the shared BlnOverWrite setting.
                     Dim blnOverWriteFile As Boolean = BlnOverWrite
-                    ' Takes the text after the last backslash as the file name, e.g.
-                    ' "C:\docs\a.txt" gives "a.txt". With no backslash, InStrRev returns 0 and the
-                    ' whole path is used.
-                    Dim strDestination As String = GetUploadFileName(Mid(StrSource, InStrRev(StrSource, "\") + 1), blnOverWriteFile)
+                    ' Takes the text after the last path separator as the file name, e.g.
+                    ' "C:\docs\a.txt" gives "a.txt".
+                    Dim strDestination As String = GetUploadFileName(Path.GetFileName(StrSource), blnOverWriteFile)
                     UploadFile(StrSource, StrDest & "/" & strDestination, blnOverWriteFile)
                     ImportingProgress(Nothing, Nothing)
                 ElseIf Directory.Exists(StrSource) Then
                     ' The source folder itself is recreated under the destination only when this
                     ' is set. Otherwise only its contents are imported.
                     If BlnCreateRootFolder Then
-                        StrDest = StrDest & "/" & GetUploadFolderName(Mid(StrSource, InStrRev(StrSource, "\") + 1))
+                        StrDest = StrDest & "/" & GetUploadFolderName(Path.GetFileName(StrSource))
                         ' If the root folder cannot be created, its contents are skipped and no
                         ' progress step is taken.
                         If Not CreateFolder(StrSource, StrDest) Then
@@ -122,7 +121,7 @@ Partial Public Class ImportProcess
                     ' The source was neither a file nor a folder when checked, so it is only
                     ' logged and the import goes on.
                     strStatus = _INCOMPLETE_
-                    StrDest = StrDest & "/" & GetUploadFolderName(Mid(StrSource, InStrRev(StrSource, "\") + 1))
+                    StrDest = StrDest & "/" & GetUploadFolderName(Path.GetFileName(StrSource))
                     LogStatus(StrSource, StrDest, "<P Class='Error'>Unable to retrieve information about the source.</P>", "Folders", " ")
                 End If
             End If

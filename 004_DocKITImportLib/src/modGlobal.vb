@@ -95,4 +95,7 @@ Err_:
         adLockOptimistic = 3
         adLockBatchOptimistic = 4
     End Enum
+    Public Const adStateOpen As Integer = 1
+    Public Const adOpenDynamic As Integer = CursorTypeEnum.adOpenDynamic
+    Public Const adLockOptimistic As Integer = LockTypeEnum.adLockOptimistic
 End Module
