@@ -301,7 +301,7 @@ ErrHandler:
 
         Str_AppName = Str_TaskName & " - " & strAppStartTime
         'First fetch the dbase path
-        Str_DbPath = Mid(System.Reflection.Assembly.GetExecutingAssembly.Location.ToString, 1, System.Reflection.Assembly.GetExecutingAssembly.Location.ToString.LastIndexOf("\"))
+        Str_DbPath = Mid(System.Reflection.Assembly.GetExecutingAssembly.Location.ToString, 1, System.Reflection.Assembly.GetExecutingAssembly.Location.ToString.LastIndexOf(Path.DirectorySeparatorChar))
         ' OpenDB and AddPermissions build the same path from StrLogPath, so this name and theirs
         ' must stay in step.
         Str_DbName = StrLogPath & "\DocKIT_Data.Src"
@@ -545,10 +545,10 @@ ErrorHandler:
             ObjTemp = DOT_NET_FILE_SHARE_INSTANCE.GetSharePermissions(StrVar_ShareName, StrVar_Folder, StrVar_Sizes, StrVar_Type)
         Else
             DOT_NET_FILE_SHARE_INSTANCE = CreateObject("SHARES_SP.CSPFilePerm")
-            ' In the file or folder branch, the path is split at its last backslash:
+            ' In the file or folder branch, the path is split at its last path separator:
             ' "C:\Data\a.doc" gives parent "C:\Data" and leaf "a.doc".
-            StrVar_ShareName = Mid(AStrSharePath, 1, InStrRev(AStrSharePath, "\") - 1)
-            StrVar_Folder = Mid(AStrSharePath, InStrRev(AStrSharePath, "\") + 1)
+            StrVar_ShareName = Mid(AStrSharePath, 1, InStrRev(AStrSharePath, Path.DirectorySeparatorChar) - 1)
+            StrVar_Folder = Mid(AStrSharePath, InStrRev(AStrSharePath, Path.DirectorySeparatorChar) + 1)
             ObjTemp = DOT_NET_FILE_SHARE_INSTANCE.GetFilePermissions(StrVar_ShareName, StrVar_Folder, StrVar_Sizes, StrVar_Type)
         End If
         DOT_NET_FILE_SHARE_INSTANCE = Nothing

@@ -21,9 +21,9 @@ Module modStartup
         If UBound(StrArg) <> 1 Then Exit Sub
         If StrArg(1) <> "/Uninstall" Then Exit Sub
 
-        ' Keeps everything up to and including the last backslash, e.g. "C:\App\Setup.exe" gives
-        ' "C:\App\".
-        GStrAPPPath = Mid(StrArg(0), 1, InStrRev(StrArg(0), "\"))
+        ' Keeps everything up to and including the last path separator, e.g. "C:\App\Setup.exe"
+        ' gives "C:\App\".
+        GStrAPPPath = Mid(StrArg(0), 1, InStrRev(StrArg(0), System.IO.Path.DirectorySeparatorChar))
         GStrSchedulePath = GStrAPPPath + "Scheduler.src"
 
         If System.IO.File.Exists(GStrSchedulePath) = False Then Exit Sub
