@@ -31,8 +31,13 @@ Public Class FileIcons
         Dim hImg As IntPtr
         Dim objIcon As System.Drawing.Icon
 
-        hImg = SHGetFileInfo(Filename, 0, objSHIconInfo, System.Runtime.InteropServices.Marshal.SizeOf(objSHIconInfo), SHGFI_ICON Or SHGFI_SMALLICON)
-        objIcon = System.Drawing.Icon.FromHandle(objSHIconInfo.hIcon)
+        Try
+            hImg = SHGetFileInfo(Filename, 0, objSHIconInfo, System.Runtime.InteropServices.Marshal.SizeOf(objSHIconInfo), SHGFI_ICON Or SHGFI_SMALLICON)
+            objIcon = System.Drawing.Icon.FromHandle(objSHIconInfo.hIcon)
+        Catch ex As DllNotFoundException
+            ' No shell32 (Mono off Windows): the runtime's icon for the file.
+            objIcon = System.Drawing.Icon.ExtractAssociatedIcon(Filename)
+        End Try
 
         hImg = Nothing
         objSHIconInfo = Nothing

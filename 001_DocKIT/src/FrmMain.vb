@@ -716,7 +716,7 @@ PROC_ERR:
     Else
       InitializeSiteRole()
     End If
-    SetColHead(2, lvwDest)
+    SetColHead(2, lvwDest, False, False)
     CreateDatabaseForSecurityInfo()
     Reset_CollectionValues()
     ReIntializeMetaType()
@@ -1137,7 +1137,7 @@ PROC_ERR:
 
       .SetPathInfo(ThisApp.Path, ThisApp.Path, ThisApp.DBPath, ThisApp.LogFile, "")
 
-1:    .SetMetaDataInfo(Not GStrMetaDataFileName = "", GStrMetaDataFileName & IIf(Not GStrMetaDataFileName = "" And Not GStrWorkSheetName = "", " (" & GStrWorkSheetName & ")", ""), Header, colColumn, ObjFileProp, , GStrDateFormat)
+1:    .SetMetaDataInfo(Not GStrMetaDataFileName = "", GStrMetaDataFileName & IIf(Not GStrMetaDataFileName = "" And Not GStrWorkSheetName = "", " (" & GStrWorkSheetName & ")", ""), Header, colColumn, ObjFileProp, "", GStrDateFormat)
 2:    .SetPermissionInfo(Gbln_AddSitePer, blnSiteCustomPer, Gbln_AddPer, blnDoclibCustomPer)
 3:    .SetDateInfo(GStr_CreatedDate, GStr_ModifiedDate)
 4:    .SetCheckOut(Gbln_Checkout, GBln_IfCheckedOutCheckIn, GBln_IfCheckedOutBySameUserCancelCheckOut, GBln_IfCheckedOutByAnotherUserCancelCheckOut)

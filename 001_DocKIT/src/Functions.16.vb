@@ -66,7 +66,7 @@ Partial Module Functions
 
         ' NumberStyles.Any also accepts currency symbols, thousands separators, parentheses and
         ' exponents in the current culture. For example, "1,234.50" is valid under en-US.
-        Return Double.TryParse(AobjInfo, Globalization.NumberStyles.Any, System.Globalization.CultureInfo.CurrentCulture, dbl)
+        Return Double.TryParse(AobjInfo, System.Globalization.NumberStyles.Any, System.Globalization.CultureInfo.CurrentCulture, dbl)
 
         Return False
     End Function
@@ -77,7 +77,7 @@ Partial Module Functions
         Dim dbl As Double
 
         ' TryParse sets dbl to 0 on failure, so "abc" and "0" both give 0.
-        Double.TryParse(AobjInfo, Globalization.NumberStyles.Any, System.Globalization.CultureInfo.CurrentCulture, dbl)
+        Double.TryParse(AobjInfo, System.Globalization.NumberStyles.Any, System.Globalization.CultureInfo.CurrentCulture, dbl)
         Return dbl
     End Function
 

@@ -114,7 +114,7 @@ ErrHandler:
 
         ' The backup folder is searched for Scheduler.bak first, then Scheduler.src. GetVersion
         ' rewrites strBackUpPath to whichever file it picked, and Upgrade copies from that path.
-        strBackUpPath = ThisApp.Path & "DocKIT_BackUp\"
+        strBackUpPath = ThisApp.Path & "DocKIT_Backup\"
 
 20:     If objFso.FileExists(ThisApp.SchedulerDBPath) Then
 21:         If GetVersion(ThisApp.SchedulerDBPath, False) <> ThisApp.DBVersion Then Kill(ThisApp.SchedulerDBPath)

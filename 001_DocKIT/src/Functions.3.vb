@@ -37,7 +37,7 @@ LocalErr:
 
     End Sub
 
-    Private Sub EnableTask(ByVal AStrTaskName As String)
+    Public Sub EnableTask(ByVal AStrTaskName As String)
 
         On Error GoTo LocalErr
 

@@ -8,7 +8,9 @@ Imports VB = Microsoft.VisualBasic
 Partial Module Functions
 
 #Region "Variable initialization"
-
+    ' Filled by SHARES_SP.CSPShares (ByRef); arrMBoxItem holds the entries being listed.
+    Dim arrDomains, arrServers, arrShares, arrMBoxItem As Object
+    Dim strItemName As String
 #End Region
 
     Private Sub EnumerateNet(ByVal oParent As TreeNode, ByVal blnAddTree As Boolean, ByRef LvSource As ListView)
@@ -85,6 +87,7 @@ Partial Module Functions
                 strMsg = ""
 14:
                 liSharesReply = NET.GetDomains(arrDomains)
+                arrMBoxItem = arrDomains
                 ' strMsg is set only by the error handler, so a failed call resumes here, shows
                 ' the message and leaves. strMsg is cleared right before each call so an older
                 ' error is not shown again.
@@ -103,6 +106,7 @@ Partial Module Functions
                 strMsg = ""
 19:
                 liSharesReply = NET.GetServers(oParent.Text, arrServers, j)
+                arrMBoxItem = arrServers
                 If strMsg <> "" Then ShowMsg(strMsg, ThisApp.ShortName, MessageBoxIcon.Information) : Exit Sub
 20:
                 ' j is passed to GetServers and its returned value is used as the progress bar

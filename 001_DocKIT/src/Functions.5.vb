@@ -302,6 +302,8 @@ Error_Handler:
 
         Return strFileType
 Error_Handler:
+        ' No shell32 (Mono off Windows): the name Windows gives a type it has no entry for.
+        If TypeOf Err.GetException Is DllNotFoundException Then Return Trim(UCase(Mid(System.IO.Path.GetExtension(Filename), 2)) & " File")
         Log_Error(Name, System.Reflection.MethodBase.GetCurrentMethod.Name, Err.Erl, _
                         Err.Number, Err.Description, "")
         Return strFileType

@@ -216,7 +216,7 @@ Partial Friend Module Functions
                 ' Each operating-system instance returned adds its own service pack and language
                 ' lines.
                 mEnum = mSearcher.Get.GetEnumerator()
-                While mEnum.MoveNext
+                While mEnum IsNot Nothing AndAlso mEnum.MoveNext
                     mclass = mEnum.Current
                     .WriteLine("Win Service Pack = " & mclass("ServicePackMajorVersion").ToString)
                     .WriteLine("Language version of the OS = " & mclass("oslanguage").ToString)

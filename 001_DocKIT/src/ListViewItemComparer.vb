@@ -5,6 +5,12 @@
 Friend Class ListViewItemComparer
     Implements IComparer
 
+    ' The DataType values the callers name; sizes such as "1,234 KB" sort as numbers.
+    Public Enum DataTypes
+        [Date] = 3
+        SizeString = 2
+    End Enum
+
     Private m_Col As Integer
     Private m_Type As Integer
     Private m_Order As SortOrder

@@ -647,6 +647,22 @@ err:     Log_Error(Me.Name, System.Reflection.MethodInfo.GetCurrentMethod.Name, 
     End Function
 
     ''' <summary>
+    ''' True, after a message, when a selected file property has the name of a field in the
+    ''' external metadata file.
+    ''' </summary>
+    Private Function IsFieldRepetedInMetaDataAndFileProp() As Boolean
+        If Not ImportMetadataOption.Checked Or IsNothing(ObjFileProp) Then Return False
+        For Each objDocKITFileProperties As DataDefinitions.DocKITFileProperties In ObjFileProp
+            If IsField_Present(objDocKITFileProperties.SPName) Then
+                Cursor.Current = Cursors.Default
+                ShowMsg(Quotes(objDocKITFileProperties.SPName) & " is present both in the external metadata file and in the file properties selection. Rename/remove the column from the external metadata file or deselect the property from the file properties list.", ThisApp.ShortName, MsgBoxStyle.Information)
+                Return True
+            End If
+        Next objDocKITFileProperties
+        Return False
+    End Function
+
+    ''' <summary>
     ''' Passes at once when no permissions are imported or a mapping was already saved. A saved
     ''' library mapping counts only when "Library only" is selected.
     ''' </summary>

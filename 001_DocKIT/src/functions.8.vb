@@ -117,7 +117,7 @@ Partial Module Functions
                 GLRepeatCnt = Nothing
                 GLRepeatDur = Nothing
                 GIRepeatFlag = Nothing
-                ATaskSched.GetRepeatTask(GLRepeatCnt, GLRepeatDur, GIRepeatFlag)
+                ATaskSched.GetRepeatTask(GLRepeatDur, GLRepeatCnt, GIRepeatFlag)
                 ' Repetition counts as on if either the count or the duration is nonzero.
                 GBRepeat = (GLRepeatCnt <> 0) Or (GLRepeatDur <> 0)
             ' Startup, logon and idle schedules have no dates or repetition, so the defaults

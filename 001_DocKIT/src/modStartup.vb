@@ -7,7 +7,7 @@ Module modStartup
     ''' This is the visible splash that InitApp uses. It is separate from the zero-sized objSplash
     ''' that Main creates and closes first.
     ''' </summary>
-    Private _frmSplash As New frmsplash
+    Private _frmSplash As frmsplash
     Public frmMan As FrmMain
     Public ThisApp As APPInfo
     ''' <summary>
@@ -65,6 +65,10 @@ Module modStartup
         ' The process list includes this process, so UBound is 0 when it runs alone. If this call
         ' raises, the handler sees Erl 1, shows a warning and resumes with iCount still 0.
         iCount = UBound(Process.GetProcessesByName(Process.GetCurrentProcess.ProcessName), 1)
+        ' Under Mono other instances are named after the runtime; those started with this exe count too.
+        For Each LObjProc As Process In Process.GetProcessesByName("mono-sgen")
+            If LObjProc.Id <> Process.GetCurrentProcess.Id AndAlso IO.File.Exists("/proc/" & LObjProc.Id & "/cmdline") AndAlso IO.File.ReadAllText("/proc/" & LObjProc.Id & "/cmdline").Contains(IO.Path.GetFileName(Application.ExecutablePath)) Then iCount += 1
+        Next
         If iCount > 0 Then
             ShowMsg("Application is already open.", ThisApp.ShortName, MessageBoxIcon.Error)
             Log_Error(Name, GetCurrentMethod.Name, 1, "CUSTOM", "Application is already open.", "")
@@ -137,6 +141,9 @@ ErrHandler:
     Private Function InitApp() As Boolean
         On Error GoTo ErrHandler
         Dim strCheckOCXErrMsg As String
+        ' Made here, not in the field initializer, so a failure is logged instead of stopping
+        ' the module before Main runs.
+        _frmSplash = New frmsplash
         With _frmSplash
             .Init()
             .Show()
