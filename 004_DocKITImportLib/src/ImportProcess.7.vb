@@ -84,6 +84,8 @@ ErrHand:
 
 #Region "Public Procedures"
     Public Sub InitProgress(ByVal strStatus As String, ByVal MaxVal As Integer, ByVal AStrSrcCaption As String, ByVal AStrDestCaption As String)
+        ' The import runs on a worker thread; the progress window is updated on its own thread.
+        If frmImporting.DefInstance.InvokeRequired Then frmImporting.DefInstance.Invoke(New Action(Of String, Integer, String, String)(AddressOf InitProgress), strStatus, MaxVal, AStrSrcCaption, AStrDestCaption) : Exit Sub
         On Error GoTo ErrHand
         With frmImporting.DefInstance
             If MaxVal >= 0 Then
@@ -123,6 +125,7 @@ ErrHand:
     End Sub
 
     Public Sub SetTask(ByVal strSource As String, ByVal strDest As String)
+        If frmImporting.DefInstance.InvokeRequired Then frmImporting.DefInstance.Invoke(New Action(Of String, String)(AddressOf SetTask), strSource, strDest) : Exit Sub
         With frmImporting.DefInstance
             If Not IsNothing(strSource) Then
                 .LblSrc.Text = strSource
@@ -137,6 +140,7 @@ ErrHand:
     End Sub
 
     Public Sub ImportingProgress(Optional ByVal AStrSrc As String = Nothing, Optional ByVal AStrDest As String = Nothing)
+        If frmImporting.DefInstance.InvokeRequired Then frmImporting.DefInstance.Invoke(New Action(Of String, String)(AddressOf ImportingProgress), AStrSrc, AStrDest) : Exit Sub
         Dim Int_Progress As Integer
 
         With frmImporting.DefInstance
@@ -159,6 +163,7 @@ ErrHand:
     End Sub
 
     Private Sub AddImportStatus(ByVal AStrImportStatus As String)
+        If frmImporting.DefInstance.InvokeRequired Then frmImporting.DefInstance.Invoke(New Action(Of String)(AddressOf AddImportStatus), AStrImportStatus) : Exit Sub
         With frmImporting.DefInstance
             .lblImportStatus.Text = "Working with item  " & .ProgressBar1.Value & "  of  " & .ProgressBar1.Maximum - 1 & vbCrLf & AStrImportStatus
             .lblImportStatus.Refresh()
@@ -330,7 +335,7 @@ ErrHand:
         Str_ActLogFileName = CreateActivityLog()
 
         InitProgress(strStatus, -1, strMetadataError, "")
-        frmImporting.DefInstance.Close()
+        If frmImporting.DefInstance.InvokeRequired Then frmImporting.DefInstance.Invoke(New MethodInvoker(AddressOf frmImporting.DefInstance.Close)) Else frmImporting.DefInstance.Close()
 
         Exit Sub
 
