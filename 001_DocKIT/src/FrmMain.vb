@@ -1381,11 +1381,12 @@ PROC_ERR:
     AtvSrcRoot = tvSource.Nodes(0)
 
     ' Source paths come from the tree's FullPath, which uses the default "\" separator. Under "My
-    ' Computer" the root text is stripped, so "My Computer\C:\Data" becomes "C:\Data". Under the
+    ' Computer" the root text is stripped, so "My Computer\C:\Data" becomes "C:\Data" (and the root
+    ' mount's "/:\tmp" becomes "\tmp"). Under the
     ' network root, the loop climbs to the second-level node, and that node's path is replaced
     ' with "\". For example, "Entire Network\DOMAIN\SERVER\Share" becomes "\\SERVER\Share".
     If (tvSource.SelectedNode.FullPath.StartsWith(AtvSrcRoot.Text)) Then
-      AStrSrcLibName = Replace(tvSource.SelectedNode.FullPath, AtvSrcRoot.Text & "\", "")
+      AStrSrcLibName = Replace(Replace(tvSource.SelectedNode.FullPath, AtvSrcRoot.Text & "\", ""), "/:", "")
     Else
       ACurNode = tvSource.SelectedNode
       While (Not IsNothing(ACurNode.Parent.Parent))
@@ -1730,7 +1731,7 @@ PROC_ERR:
       Else
 8:      If Mid(.Tag, 2, 1) = 1 Then
 9:        .Tag = Mid(.Tag, 1, 1) & "2"
-10:       LvwSorter.Order = SortOrder.Descending
+10:       LvwSorter.Order = Windows.Forms.SortOrder.Descending
 
         Else
 12:       .Tag = Mid(.Tag, 1, 1) & "1"

@@ -135,8 +135,9 @@ LocalErr:
 
         Dim tfullpath As String
         tfullpath = oParent.FullPath
-        ' For example, "My Computer\C:\Docs" becomes "C:\Docs".
-        tfullpath = Replace(tfullpath, "My Computer\", "")
+        ' For example, "My Computer\C:\Docs" becomes "C:\Docs", and "My Computer\/:\tmp" (the
+        ' root mount "/" shown as "/:") becomes "\tmp".
+        tfullpath = Replace(Replace(tfullpath, "My Computer\", ""), "/:", "")
 
         Select Case oParent.Tag
             Case "E", "Domains", "Server"

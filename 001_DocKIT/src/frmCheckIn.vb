@@ -190,7 +190,7 @@ err:    BlnLock = False
         On Error GoTo err
 
         If BlnLock = True Then Exit Sub
-        BlnLock = False
+        BlnLock = True
 
         With frmCharMap
             ' The overwrite settings in the mapping dialog are shown only in the mode with the

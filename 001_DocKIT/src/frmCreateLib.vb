@@ -139,9 +139,10 @@ CatchException:
                     ' SelectedIndex also indexes the matching template object. Both lists must
                     ' always be added to together.
                     Me.CmbDocumentTemplateObjs.Items.Add(SPDocTemplate)
-                    If SPDocTemplate.DefaultTemplate Then
-                        ' If several templates are marked default, the last one listed wins. If
-                        ' none are, nothing is selected until the user picks one.
+                    If SPDocTemplate.DefaultTemplate <> "" Then
+                        ' DefaultTemplate is the template file's URL. If several templates have
+                        ' one, the last one listed wins. If none do, nothing is selected until the
+                        ' user picks one.
                         Me.CmbDocumentTemplates.SelectedIndex = Me.CmbDocumentTemplates.Items.Count - 1
                     End If
                 End If

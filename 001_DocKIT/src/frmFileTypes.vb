@@ -132,7 +132,7 @@ L0:
 
         ' The function returns False only when the error handler runs. In that case the built-in
         ' list is used.
-        If LoadFromRegistry(AStrFileTypes) = False Then
+        If LoadFromRegistry(AStrFileTypes) = False Or lvwFiles.Items.Count = 0 Then
             LoadStandardTypes()
         End If
 

@@ -194,8 +194,8 @@ ErrorHandler:
         System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.WaitCursor
         ' The previous run's error log is removed so its entries do not carry over into this
         ' extraction.
-        If IO.File.Exists(ThisApp.LogPath & "MetaDataError.Txt") Then
-            IO.File.Delete(ThisApp.LogPath & "MetaDataError.Txt")
+        If IO.File.Exists(ThisApp.LogPath & "MetaDataError.txt") Then
+            IO.File.Delete(ThisApp.LogPath & "MetaDataError.txt")
         End If
         Functions.SetStatus("Extracting field list...")
 

@@ -85,6 +85,7 @@ Public Class frmScheduleHistory
     End Sub
 
     Private Sub LoadTask(ByVal AstrTaskName As String)
+        On Error GoTo LOAD_PROFILE_HISTORY_GRID
         Dim r As Integer
         Dim LErr As Boolean = False
         Dim adoCon As Object

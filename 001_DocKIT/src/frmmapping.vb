@@ -106,8 +106,8 @@ L1:
 
     Private Sub VsPermGrid_KeyDownEvent(ByVal sender As Object, ByVal e As AxVSFlex7._IVSFlexGridEvents_KeyDownEvent) Handles VsPermGrid.KeyDownEvent
         With VsPermGrid
-            If e.keyCode = Keys.Alt Or Keys.O Then Exit Sub
-            If e.keyCode = Keys.Alt Or Keys.F4 Then Exit Sub
+            If e.keyCode = (Keys.Alt Or Keys.O) Then Exit Sub
+            If e.keyCode = (Keys.Alt Or Keys.F4) Then Exit Sub
             If e.keyCode = Keys.F4 Then
                 PrepareCbRoles()
             ElseIf e.keyCode >= Keys.A And e.keyCode <= Keys.Z Then
@@ -176,8 +176,8 @@ L0:
 
     Private Sub VsRights_KeyDownEvent(ByVal sender As Object, ByVal e As AxVSFlex7._IVSFlexGridEvents_KeyDownEvent) Handles vsRights.KeyDownEvent
         With vsRights
-            If e.keyCode = Keys.Alt Or Keys.O Then Exit Sub
-            If e.keyCode = Keys.Alt Or Keys.F4 Then Exit Sub
+            If e.keyCode = (Keys.Alt Or Keys.O) Then Exit Sub
+            If e.keyCode = (Keys.Alt Or Keys.F4) Then Exit Sub
 
             If e.keyCode = Keys.F4 Then
                 PrepareCC()

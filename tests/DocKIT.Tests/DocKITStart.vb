@@ -23,6 +23,10 @@ Public Module DocKITStart
         ThisApp.SchedulerDBPath = ThisApp.Path & "Scheduler.src"
         ThisApp.LogFile = ThisApp.LogPath & "DocKITErrorLog.txt"
         Functions.objFso = CreateObject("Scripting.FileSystemObject")
+        ' A new process starts with nothing queued; tests before this one may have left items.
+        Functions.GobjItems.Clear()
+        Functions.GobjNewLibraries.Clear()
+        Functions.GobjDistinctLibraries.Clear()
         ' What CheckEval leaves for a valid full licence.
         ThisApp.EvalType = modStartup.FENNODEXEvalType.FENNODEXEvalTypeFull
         ThisApp.IsEvalPeriodExpired = False
