@@ -337,4 +337,159 @@ Public Class ImportSettingsTests
         Assert.Equal("YPDF," & ext, code)
     End Sub
 
+    <Fact>
+    Public Sub FilePropertyRule_NameOfAMetadataColumn_IsRefused()
+        Dim a As String = MakeFile("a.txt"), col As String = "Clash" & Tag
+        Dim result As DialogResult
+        ExtractMetadata(MakeCsv({"Path", col}, {a, "Plan"}), Sub(f)
+                                                                f.ImportFilePropertiesOption.PerformClick()
+                                                                f.CmdFileProperties.PerformClick()
+                                                                f.cmdOk.PerformClick()
+                                                                result = f.DialogResult
+                                                                f.DialogResult = DialogResult.Cancel
+                                                            End Sub, Sub(f) f.Tag = Nothing)
+        OnForm(Of frmMapDataTypes)(Sub(f) f.cmdOk.PerformClick())
+        OnForm(Of frmFileProp)(Sub(f)
+                                   f.ChkTitle.Checked = True
+                                   f.TxtTitle.Text = col
+                                   f.cmdOK.PerformClick()
+                               End Sub)
+        Import(a)
+        Assert.NotEqual(DialogResult.OK, result)
+        Assert.Contains(Messages, Function(m) m.StartsWith("'" & col & "' is present both in the external metadata file and in the file properties"))
+    End Sub
+
+    ''' <summary>A key pressed on a control (the grid's "..." cell opens its dialog on Enter).</summary>
+    Private Shared Sub Press(ByVal AControl As Control, ByVal AKey As Keys)
+        AControl.GetType.GetMethod("OnKeyDown", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(AControl, New Object() {New KeyEventArgs(AKey)})
+    End Sub
+
+    <Fact>
+    Public Sub OptionalValues_ChoicesDefaultAndMinMax_AreGivenToTheNewColumns()
+        Dim a As String = MakeFile("a.txt"), hue As String = "Hue" & Tag, qty As String = "Qty" & Tag
+        ExtractMetadata(MakeCsv({"Path", hue, qty}, {a, "Red", "7"}), Sub(f) f.cmdOk.PerformClick(), Sub(f) f.Tag = Nothing)
+        OnForm(Of frmMapDataTypes)(Sub(f)
+                                       f.flxDataTypes.TextMatrix(1, 1) = "Choice (Drop-Down Menu/Radio Buttons)"
+                                       f.flxDataTypes.TextMatrix(2, 1) = "Number"
+                                       For r As Integer = 1 To 2
+                                           f.flxDataTypes.Row = r
+                                           f.flxDataTypes.Col = 3
+                                           Press(f.flxDataTypes, Keys.Enter)
+                                       Next
+                                       f.cmdOk.PerformClick()
+                                   End Sub)
+        OnForm(Of frmOptionalValues)(Sub(f)
+                                         f.txtChoices.Text = "Red" & vbCrLf & "Blue"
+                                         f.txtD.Text = "Blue"
+                                         f.cmdOk.PerformClick()
+                                     End Sub)
+        OnForm(Of frmOptionalValues)(Sub(f)
+                                         f.txtMin.Text = "1"
+                                         f.txtMax.Text = "10"
+                                         f.txtDe.Text = "5"
+                                         f.cmdOk.PerformClick()
+                                     End Sub)
+        Dim dest As String = Import(a)
+        Dim fields As SPFieldCollection = Web.Lists("Shared Documents").Fields
+        Assert.Equal(New String() {"Red", "Blue"}, fields.GetField(hue).Choices.Cast(Of String).ToArray)
+        Assert.Equal("Blue", fields.GetField(hue).DefaultValue)
+        Assert.Equal(New Double() {1, 10}, {fields.GetField(qty).MinimumValue, fields.GetField(qty).MaximumValue})
+        Assert.Equal("5", fields.GetField(qty).DefaultValue)
+        Assert.Equal("Red", Web.GetFile(dest & "/a.txt").Item(hue))
+    End Sub
+
+    <Fact>
+    Public Sub CustomMapping_RightsGivenToASourceUser_AreItsRightsOnTheLibrary()
+        Dim file As String = MakeFile("c.txt"), user As String = ""
+        OnForm(Of frmCheckIn)(Sub(f)
+                                  f.optLib.PerformClick()
+                                  Ctl(f, "cmdPermissions").PerformClick()
+                                  f.cmdOk.PerformClick()
+                              End Sub)
+        OnForm(Of frmmapping)(Sub(f)
+                                  f.cmdLibCusRights.PerformClick()
+                                  f.cmdSave.PerformClick()
+                              End Sub)
+        OnForm(Of frmCustomMapping)(Sub(f)
+                                        For Each item As ListViewItem In f.lvUsers.Items
+                                            item.Selected = item.Text.EndsWith("\" & Environment.UserName, StringComparison.OrdinalIgnoreCase)
+                                            If item.Selected Then user = item.Text
+                                        Next
+                                        For Each item As ListViewItem In f.lvSiteGroup.Items
+                                            item.Selected = (item.Text = "Cancel Check-Out" Or item.Text = "View List Items")
+                                        Next
+                                        f.cmdAdd.PerformClick()
+                                        f.cmdOk.PerformClick()
+                                    End Sub)
+        Import(file)
+        Assert.True(blnDoclibCustomPer)
+        Dim w As SPWeb = Web()
+        Assert.Equal(SPRights.CancelCheckout Or SPRights.ViewListItems, w.Lists("Shared Documents").Permissions(w.Users(user)).PermissionMask)
+    End Sub
+
+    <Fact>
+    Public Sub MetadataFilter_RowsFilteredOut_AreNotImportedByTheScheduledRun()
+        Dim a As String = MakeFile("a.txt"), b As String = MakeFile("b.txt"), task As String = "Filter" & Tag
+        Dim csv As String = MakeCsv({"Path", "Dept"}, {a, "Sales"}, {b, "Audit"})
+        Dim modMain As Type = Assembly.Load("DocKITScheduler").GetType("DocKITScheduler.modMain")
+        Dim runs As String = Environment.CurrentDirectory & "\Schedule\" & task
+        OnForm(Of frmCondImportSet)(Sub(f)
+                                        f.txtTaskName.Text = task
+                                        f.txtSourceDirect.Text = Src
+                                        f.cmdAddDirect.PerformClick()
+                                        f.cmdDest.PerformClick()
+                                        f.chkImport.Checked = True
+                                        f.cmdImpSet.PerformClick()
+                                        f.tabSchSet.SelectedTab = f.tabRule
+                                        f.OptMetadataFilter.Checked = True
+                                        f.cmdMetaFilter.PerformClick()
+                                        f.tabSchSet.SelectedTab = f.tabSchedule
+                                        f.cboScheduleTask.SelectedItem = "Daily"
+                                        GStrPassword = "pw"
+                                        f.cmdApply.PerformClick()
+                                    End Sub)
+        OnForm(Of frmConnect)(Sub(f)
+                                  ' It fills its tree when activated, which xvfb (no window manager) does not do.
+                                  GetType(Form).GetMethod("OnActivated", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f, New Object() {EventArgs.Empty})
+                                  Dim found As TreeNode = Nothing, todo As New Queue(Of TreeNode)(f.tvTarget.Nodes.Cast(Of TreeNode))
+                                  Do While found Is Nothing
+                                      Dim n As TreeNode = todo.Dequeue()
+                                      n.Expand()
+                                      If n.Text = "Shared Documents" Then found = n
+                                      n.Nodes.Cast(Of TreeNode).ToList.ForEach(AddressOf todo.Enqueue)
+                                  Loop
+                                  f.tvTarget.SelectedNode = found
+                                  f.cmdOk.PerformClick()
+                              End Sub)
+        ExtractMetadata(csv, Sub(f) f.cmdOk.PerformClick(), Sub(f) f.Tag = Nothing)
+        OnForm(Of frmMapDataTypes)(Sub(f) f.cmdOk.PerformClick())
+        OnForm(Of frmMetadataFilter)(Sub(f)
+                                         f.cmbColumn.SelectedItem = "Dept"
+                                         f.cmbOperator.SelectedItem = "="
+                                         f.cmbValue.SelectedItem = "Sales"
+                                         f.cmdAnd.PerformClick()
+                                         f.cmdOk.PerformClick()
+                                     End Sub)
+        OnForm(Of frmScheduleMain)(Sub(f) f.Close())
+        Try
+            Run(Sub() GetType(FrmMain).GetMethod("DoTask", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Frm, New Object() {"Conditional Import"}))
+            ' modMain.Main's steps after its licence check.
+            IO.Directory.CreateDirectory(runs)
+            IO.File.Copy("DocKIT2003Logo.Gif", runs & "\DocKIT2003Logo.Gif")
+            Dim state As Action(Of String, Object) = Sub(n, v) modMain.GetField(n, BindingFlags.NonPublic Or BindingFlags.Static).SetValue(Nothing, v)
+            state("strAppPath", Environment.CurrentDirectory & "\")
+            state("Str_TaskName", task)
+            state("StrLogPath", runs)
+            state("Bln_IsFullVersion", True)
+            modMain.GetMethod("Process").Invoke(Nothing, Nothing)
+        Finally
+            If DeleteTask(task) Then ClearTaskData(task, True)
+            If IO.Directory.Exists(runs) Then IO.Directory.Delete(runs, True)
+        End Try
+        Dim dest As String = "Shared Documents/" & IO.Path.GetFileName(Src)
+        Assert.Equal("Sales", Web.GetFile(dest & "/a.txt").Item("Dept"))
+        Assert.False(Web.GetFile(dest & "/b.txt").Exists)
+        Assert.Equal("[Dept] = 'Sales'", GStrMetaActual)
+    End Sub
+
 End Class
