@@ -109,8 +109,7 @@ Public Class FileIcons
 12:             objLViewItem.SubItems.Add(" ")
                 objLViewItem.SubItems.Add("File Folder")
                 objLViewItem.SubItems.Add(objFSODir.LastWriteTime)
-                ' The path with "\" separators, as the callers cut names at "\" (Linux paths too).
-                objLViewItem.Tag = Replace(objFSODir.FullName, "/", "\")
+                objLViewItem.Tag = objFSODir.FullName
 13:             AListView.Items.Add(objLViewItem)
             End If
             frmMan.UpdateProgressBar()
@@ -142,7 +141,7 @@ Public Class FileIcons
 23:             objLViewItem.SubItems.Add(FormatNumber(Math.Ceiling(objFSOFile.Length / 1024), NumDigitsAfterDecimal:=0, GroupDigits:=TriState.True) & " KB") ' Ceiling - round to superior
                 objLViewItem.SubItems.Add(strDocs)
                 objLViewItem.SubItems.Add(objFSOFile.LastWriteTime)
-                objLViewItem.Tag = Replace(objFSOFile.FullName, "/", "\")
+                objLViewItem.Tag = objFSOFile.FullName
 24:             AListView.Items.Add(objLViewItem)
                 objLViewItem = Nothing
                 frmMan.UpdateProgressBar()
