@@ -433,13 +433,7 @@ ErrHandler:
                 If blnCreatedDateLastImport Or blnModifiedDateLastImport Then
                     'Times recorded by UpdateFileTimes at the last import of this task; no row means never imported
                     Dim LObjCn As Object = OpenConnection(Str_DbPath & "\Scheduler.src")
-                    Dim LObjRs As Object = CreateObject("ADODB.Recordset")
-                    Dim LObjCmd As Object = CreateObject("ADODB.Command")
-                    LObjCmd.ActiveConnection = LObjCn
-                    LObjCmd.CommandText = "select * from tblSchBackUp where Sch_TaskName=? and Bp_FileName=?"
-                    LObjCmd.Parameters.Append(LObjCmd.CreateParameter("T", 202, 1, Math.Max(Len(Str_TaskName), 1), Str_TaskName))
-                    LObjCmd.Parameters.Append(LObjCmd.CreateParameter("F", 202, 1, Math.Max(Len(AStrSrcFile), 1), AStrSrcFile))
-                    LObjRs.Open(LObjCmd, Type.Missing, 0, 1)
+                    Dim LObjRs As Object = OpenFileTimes(LObjCn, AStrSrcFile, 0, 1)
                     If LObjRs.Eof Then
                         LBlnCreated = blnCreatedDateLastImport
                         LBlnModified = blnModifiedDateLastImport
@@ -482,18 +476,24 @@ ErrHandler:
         Return LBlnOk
     End Function
 
+    'Opens the task's tblSchBackUp row for the file (none when it was never imported).
+    Private Function OpenFileTimes(ByVal ACn As Object, ByVal AStrSrcFile As String, ByVal ACursor As Integer, ByVal ALock As Integer) As Object
+        Dim LObjRs As Object = CreateObject("ADODB.Recordset")
+        Dim LObjCmd As Object = CreateObject("ADODB.Command")
+        LObjCmd.ActiveConnection = ACn
+        LObjCmd.CommandText = "select * from tblSchBackUp where Sch_TaskName=? and Bp_FileName=?"
+        LObjCmd.Parameters.Append(LObjCmd.CreateParameter("T", 202, 1, Math.Max(Len(Str_TaskName), 1), Str_TaskName))
+        LObjCmd.Parameters.Append(LObjCmd.CreateParameter("F", 202, 1, Math.Max(Len(AStrSrcFile), 1), AStrSrcFile))
+        LObjRs.Open(LObjCmd, Type.Missing, ACursor, ALock)
+        Return LObjRs
+    End Function
+
     'Records the file's created and last modified times for this task in tblSchBackUp of Scheduler.src,
     'where the "changed from the last import" rules read them.
     Private Sub UpdateFileTimes(ByVal AStrSrcFile As String)
         Try
             Dim LObjCn As Object = OpenConnection(Str_DbPath & "\Scheduler.src")
-            Dim LObjRs As Object = CreateObject("ADODB.Recordset")
-            Dim LObjCmd As Object = CreateObject("ADODB.Command")
-            LObjCmd.ActiveConnection = LObjCn
-            LObjCmd.CommandText = "select * from tblSchBackUp where Sch_TaskName=? and Bp_FileName=?"
-            LObjCmd.Parameters.Append(LObjCmd.CreateParameter("T", 202, 1, Math.Max(Len(Str_TaskName), 1), Str_TaskName))
-            LObjCmd.Parameters.Append(LObjCmd.CreateParameter("F", 202, 1, Math.Max(Len(AStrSrcFile), 1), AStrSrcFile))
-            LObjRs.Open(LObjCmd, Type.Missing, 2, 3)
+            Dim LObjRs As Object = OpenFileTimes(LObjCn, AStrSrcFile, 2, 3)
             If LObjRs.Eof Then
                 LObjRs.AddNew()
                 LObjRs("Sch_TaskName").Value = Str_TaskName
