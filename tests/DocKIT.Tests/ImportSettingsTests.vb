@@ -481,6 +481,7 @@ Public Class ImportSettingsTests
             state("Str_TaskName", task)
             state("StrLogPath", runs)
             state("Bln_IsFullVersion", True)
+            SchedulerTests.FreshLists(modMain)
             modMain.GetMethod("Process").Invoke(Nothing, Nothing)
         Finally
             If DeleteTask(task) Then ClearTaskData(task, True)

@@ -46,7 +46,16 @@ Public Class SchedulerTests
         SetState("Str_TaskName", ATask)
         SetState("Bln_IsFullVersion", True)
         SetState("StrLogPath", RunFolder)
+        FreshLists(ModMain)
         ModMain.GetMethod("Process").Invoke(Nothing, Nothing)
+    End Sub
+
+    ''' <summary>A new scheduler process starts with empty lists; a run before this one in the test process left its own.</summary>
+    Friend Shared Sub FreshLists(ByVal AModMain As Type)
+        For Each name As String In New String() {"Obj_Header", "CharMap", "GObjItems", "GobjNewLibraries", "GobjDistinctLibraries"}
+            Dim fi As FieldInfo = AModMain.GetField(name, BindingFlags.NonPublic Or BindingFlags.Static)
+            fi.SetValue(Nothing, Activator.CreateInstance(fi.FieldType))
+        Next
     End Sub
 
     Private Function Rows(ByVal ASql As String) As List(Of Dictionary(Of String, Object))
