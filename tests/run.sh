@@ -8,7 +8,7 @@ runner="$(dotnet nuget locals global-packages -l | sed 's/^global-packages: //')
 export MONO_IOMAP=all
 cd bin
 # The SharePoint stand-in server, on a store of its own for this run.
-export DOCKIT_SP_STORE="$(mktemp -d)/SharePointStore" DOCKIT_SP_PORT=8091
+export DOCKIT_SP_STORE="$(mktemp -d)/SharePointStore" DOCKIT_SP_PORT=$((20000 + RANDOM % 20000))
 mono SharePointServer.exe > ../tests/sp-server.log 2>&1 &
 server=$!
 trap 'kill $server 2>/dev/null' EXIT

@@ -109,7 +109,8 @@ Public Class FileIcons
 12:             objLViewItem.SubItems.Add(" ")
                 objLViewItem.SubItems.Add("File Folder")
                 objLViewItem.SubItems.Add(objFSODir.LastWriteTime)
-                objLViewItem.Tag = objFSODir.FullName
+                ' The path with "\" separators, as the callers cut names at "\" (Linux paths too).
+                objLViewItem.Tag = Replace(objFSODir.FullName, "/", "\")
 13:             AListView.Items.Add(objLViewItem)
             End If
             frmMan.UpdateProgressBar()
@@ -141,7 +142,7 @@ Public Class FileIcons
 23:             objLViewItem.SubItems.Add(FormatNumber(Math.Ceiling(objFSOFile.Length / 1024), NumDigitsAfterDecimal:=0, GroupDigits:=TriState.True) & " KB") ' Ceiling - round to superior
                 objLViewItem.SubItems.Add(strDocs)
                 objLViewItem.SubItems.Add(objFSOFile.LastWriteTime)
-                objLViewItem.Tag = objFSOFile.FullName
+                objLViewItem.Tag = Replace(objFSOFile.FullName, "/", "\")
 24:             AListView.Items.Add(objLViewItem)
                 objLViewItem = Nothing
                 frmMan.UpdateProgressBar()

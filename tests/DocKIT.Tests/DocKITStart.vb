@@ -22,6 +22,8 @@ Public Module DocKITStart
         ThisApp.DBPath = ThisApp.Path & "DocKIT_Data.mdb"
         ThisApp.SchedulerDBPath = ThisApp.Path & "Scheduler.src"
         ThisApp.LogFile = ThisApp.LogPath & "DocKITErrorLog.txt"
+        Dim startup As Type = GetType(FrmMain).Assembly.GetType("DocKIT.modStartup")
+        blnIsSPS = CBool(startup.GetMethod("IsSPS", BindingFlags.NonPublic Or BindingFlags.Static).Invoke(Nothing, Nothing))
         Functions.objFso = CreateObject("Scripting.FileSystemObject")
         ' A new process starts with nothing queued; tests before this one may have left items.
         Functions.GobjItems.Clear()
@@ -32,7 +34,7 @@ Public Module DocKITStart
         ThisApp.IsEvalPeriodExpired = False
         ThisApp.LicenseType = "Single License"
         GBlnIsFullVersion = True
-        Dim initApp As MethodInfo = GetType(FrmMain).Assembly.GetType("DocKIT.modStartup").GetMethod("InitApp", BindingFlags.NonPublic Or BindingFlags.Static)
+        Dim initApp As MethodInfo = startup.GetMethod("InitApp", BindingFlags.NonPublic Or BindingFlags.Static)
         If Not CBool(initApp.Invoke(Nothing, Nothing)) Then Throw New InvalidOperationException("InitApp refused to start: see bin/Log/DocKITErrorLog.txt")
         Return frmMan
     End Function

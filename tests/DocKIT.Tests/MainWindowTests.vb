@@ -1,0 +1,597 @@
+Imports DocKIT
+Imports DocKIT.Functions
+Imports Microsoft.SharePoint
+Imports Xunit
+
+''' <summary>
+''' The main window's jobs, each from its menu, toolbar button or popup item to its result in the
+''' SharePoint stand-in's store (the server the test command starts, port DOCKIT_SP_PORT). Modal
+''' dialogs are driven from a timer that finds them in a copy of Application.OpenForms; message
+''' boxes (ShowMsg, Ask) are answered there too and their texts kept in Boxes.
+''' </summary>
+Public Class MainWindowTests
+    Implements IDisposable
+
+    Private Shared ReadOnly Url As String = "http://127.0.0.1:" & Environ("DOCKIT_SP_PORT") & "/"
+    Private ReadOnly Boxes As New List(Of String)
+    Private ReadOnly Steps As New List(Of KeyValuePair(Of Type, Func(Of Form, Boolean)))
+    Private ReadOnly Seen As New List(Of Form)
+    Private BoxAnswer As String = "Yes"
+    Private ReadOnly Ticker As New Timer With {.Interval = 150}
+    Private ReadOnly Temp As String = IO.Path.Combine(IO.Path.GetTempPath(), "dkt" & Guid.NewGuid.ToString("N").Substring(0, 8))
+    Private frm As FrmMain
+    ' Names of their own, so the store's earlier files never stand in for this test's.
+    Private ReadOnly FileA As String = IO.Path.GetFileName(Temp) & "a.txt"
+    Private ReadOnly SubDir As String = IO.Path.GetFileName(Temp) & "R"
+    Private Deadline As Date = Now.AddSeconds(120)
+
+    Public Sub New()
+        AddHandler Ticker.Tick, AddressOf OnTick
+        Ticker.Start()
+        IO.Directory.CreateDirectory(IO.Path.Combine(Temp, SubDir))
+        IO.File.WriteAllText(IO.Path.Combine(Temp, FileA), New String("a"c, 3000))
+        IO.File.WriteAllText(IO.Path.Combine(Temp, "b.csv"), "x")
+        IO.File.WriteAllText(IO.Path.Combine(Temp, SubDir, "q1.txt"), "q1")
+        Try
+            frm = StartBehindLicence()
+        Catch ex As Exception
+            Throw New Exception(String.Join(vbLf, Boxes), ex)
+        End Try
+        frm.Show()
+        Application.DoEvents()
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        GobjItems.Clear()
+        GobjNewLibraries.Clear()
+        frm.Close()
+        Ticker.Dispose()
+        IO.Directory.Delete(Temp, True)
+    End Sub
+
+    ' Answers message boxes with BoxAnswer (or their only button) and runs the first waiting step
+    ' on the dialog it is for.
+    Private Sub OnTick(ByVal sender As Object, ByVal e As EventArgs)
+        If Now > Deadline Then
+            ' Something waits for an answer no step gives: close it so the test fails instead of hanging.
+            Deadline = Now.AddSeconds(20)
+            For Each f As Form In New ArrayList(Application.OpenForms)
+                If f IsNot frm AndAlso f.Visible Then
+                    Boxes.Add("timed out: " & f.Text)
+                    f.Close()
+                End If
+            Next
+        End If
+        For Each f As Form In New ArrayList(Application.OpenForms)
+            If Not f.Visible Or Seen.Contains(f) Then Continue For
+            If f.GetType.Name = "MessageBoxForm" Then
+                Seen.Add(f)
+                Boxes.Add(f.Text & ": " & f.GetType.GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(f))
+                Dim b As Button = Nothing
+                For Each c As Control In f.Controls
+                    If TypeOf c Is Button AndAlso (b Is Nothing Or c.Text.Replace("&", "") = BoxAnswer) Then b = c
+                Next
+                b.PerformClick()
+            ElseIf Steps.Count > 0 AndAlso Steps(0).Key.IsInstanceOfType(f) Then
+                Dim st As KeyValuePair(Of Type, Func(Of Form, Boolean)) = Steps(0)
+                Steps.RemoveAt(0)
+                Seen.Add(f)
+                ' Run outside the tick: Mono fires no tick while one runs, and the step may
+                ' open dialogs and message boxes that need answering.
+                f.BeginInvoke(New MethodInvoker(Sub()
+                                                    Try
+                                                        If st.Value(f) Then Exit Sub
+                                                    Catch ex As Exception
+                                                        Boxes.Add("step failed: " & ex.ToString)
+                                                        Exit Sub
+                                                    End Try
+                                                    Steps.Insert(0, st)
+                                                    Seen.Remove(f)
+                                                End Sub))
+            End If
+        Next
+    End Sub
+
+    ' Queues AAct for the next shown dialog of type T, run once AReady (if given) holds for it.
+    Private Sub WhenShown(Of T As Form)(ByVal AAct As Action(Of T), Optional ByVal AReady As Func(Of T, Boolean) = Nothing)
+        Steps.Add(New KeyValuePair(Of Type, Func(Of Form, Boolean))(GetType(T), Function(f As Form) As Boolean
+                                                                                    If AReady IsNot Nothing AndAlso Not AReady(CType(f, T)) Then Return False
+                                                                                    AAct(CType(f, T))
+                                                                                    Return True
+                                                                                End Function))
+    End Sub
+
+    ' Xvfb has no window manager to activate a dialog: raise its Activated as activation would.
+    Private Shared Function Activated(ByVal AForm As Form) As Boolean
+        GetType(Form).GetMethod("OnActivated", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(AForm, New Object() {EventArgs.Empty})
+        Return True
+    End Function
+
+    ' Clicks a toolbar button of the main window, as its toolbar raises ButtonClick.
+    Private Shared Sub Click(ByVal AButton As ToolBarButton)
+        GetType(ToolBar).GetMethod("OnButtonClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(AButton.Parent, New Object() {New ToolBarButtonClickEventArgs(AButton)})
+        Application.DoEvents()
+    End Sub
+
+    Private Shared Function Child(ByVal ANodes As TreeNodeCollection, ByVal AText As String) As TreeNode
+        For Each n As TreeNode In ANodes
+            If n.Text = AText Then Return n
+        Next
+        Return Nothing
+    End Function
+
+    Private Shared Function Row(ByVal ALv As ListView, ByVal AText As String) As ListViewItem
+        For Each li As ListViewItem In ALv.Items
+            If li.Text = AText Then Return li
+        Next
+        Return Nothing
+    End Function
+
+    ' Connect: frmConnect lists the farm's virtual server and its site collection; the team site
+    ' is picked and OK fills the destination tree.
+    Private Sub Connect()
+        WhenShown(Of frmConnect)(Sub(d)
+                                     Dim vs As TreeNode = d.tvTarget.Nodes(0).Nodes(0)
+                                     vs.Expand()
+                                     d.tvTarget.SelectedNode = vs.Nodes(0)
+                                     d.cmdOk.PerformClick()
+                                 End Sub, Function(d) Activated(d) AndAlso d.tvTarget.Nodes(0).Nodes(0).Tag IsNot Nothing)
+        Click(frm.TlbrMiddleConnect)
+    End Sub
+
+    ' Selects the source folder APath: My Computer, the drive "/:", then each folder.
+    Private Sub SelectSource(ByVal APath As String)
+        Dim n As TreeNode = Child(frm.tvSource.Nodes, "My Computer")
+        frm.tvSource.SelectedNode = n
+        n = Child(n.Nodes, "/:")
+        frm.tvSource.SelectedNode = n
+        For Each part As String In APath.Trim("/"c).Split("/"c)
+            n = Child(n.Nodes, part)
+            frm.tvSource.SelectedNode = n
+        Next
+        Application.DoEvents()
+    End Sub
+
+    ' Selects a destination node by its texts below the site: e.g. "Document Libraries", "Shared Documents".
+    Private Function SelectDest(ByVal ParamArray ATexts() As String) As TreeNode
+        Dim n As TreeNode = frm.tvDestination.Nodes(0)
+        For Each t As String In ATexts
+            n.Expand()
+            n = Child(n.Nodes, t)
+        Next
+        frm.tvDestination.SelectedNode = n
+        Application.DoEvents()
+        Return n
+    End Function
+
+    Private Shared Function OpenWeb() As SPWeb
+        Return New SPSite(Url).OpenWeb()
+    End Function
+
+    ' ---------------------------------------------------------------------------------------
+    ' 1. Browse the source
+
+    <Fact>
+    Public Sub SourceListsDriveFoldersAndFilesWithTypeSizeDateSortsAndOpens()
+        SelectSource(Temp)
+        Dim a As ListViewItem = Row(frm.lvwSrc, FileA)
+        Assert.NotNull(a)
+        Assert.Equal("Size", frm.lvwSrc.Columns(1).Text)
+        Assert.Equal("File Folder", Row(frm.lvwSrc, SubDir).SubItems(2).Text)
+        Assert.True(a.ImageIndex >= 0)
+        Assert.Contains("3", a.SubItems(1).Text)
+        Assert.NotEqual("", a.SubItems(2).Text.Trim)
+        Assert.True(IsDate(a.SubItems(3).Text))
+        ' Size column sorted twice: descending puts the largest file (a.txt) above b.csv.
+        frm.GetType.GetMethod("lvwSrc_ColumnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(frm, New Object() {frm.lvwSrc, New ColumnClickEventArgs(1)})
+        frm.GetType.GetMethod("lvwSrc_ColumnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(frm, New Object() {frm.lvwSrc, New ColumnClickEventArgs(1)})
+        Assert.True(frm.lvwSrc.Items.IndexOf(Row(frm.lvwSrc, FileA)) < frm.lvwSrc.Items.IndexOf(Row(frm.lvwSrc, "b.csv")))
+        ' Double-click on a folder row opens its node and lists its files.
+        frm.lvwSrc.FocusedItem = Row(frm.lvwSrc, SubDir)
+        frm.GetType.GetMethod("lvwSrc_DoubleClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(frm, New Object() {frm.lvwSrc, EventArgs.Empty})
+        Assert.Equal(SubDir, frm.tvSource.SelectedNode.Text)
+        Assert.NotNull(Row(frm.lvwSrc, "q1.txt"))
+    End Sub
+
+    <Fact>
+    Public Sub EntireNetworkListsNothingWithoutOS()
+        Dim n As TreeNode = Child(frm.tvSource.Nodes, "Entire Network")
+        frm.tvSource.SelectedNode = n
+        n.Expand()
+        Application.DoEvents()
+        Assert.Equal(0, n.Nodes.Count)
+        Assert.Equal(0, frm.lvwSrc.Items.Count)
+    End Sub
+
+    ' ---------------------------------------------------------------------------------------
+    ' 2. Connect, 3. Browse the destination
+
+    <Fact>
+    Public Sub ConnectFillsDestinationWithTheSitesLibraries()
+        Connect()
+        Assert.Equal("", String.Join(vbLf, Boxes))
+        Assert.Equal(Url, frm.txtServerName.Text)
+        Dim root As TreeNode = frm.tvDestination.Nodes(0)
+        Assert.Equal("Team Web Site", root.Text)
+        Dim docs As TreeNode = SelectDest("Document Libraries", "Shared Documents")
+        Assert.Equal("DoLib", docs.Tag)
+        Assert.True(frm.TlbrMiddleRefresh.Enabled)
+    End Sub
+
+    <Fact>
+    Public Sub RefreshDestinationReloadsTheStoreAndAsksBeforeDroppingTheQueue()
+        Connect()
+        Dim name As String = IO.Path.GetFileName(Temp)
+        OpenWeb().Lists.Add(name, "", SPListTemplateType.DocumentLibrary)
+        GobjItems.Add(Temp, "Shared Documents", "Shared Documents")
+        BoxAnswer = "No"
+        frm.MnuFileRefreshDestination.PerformClick()
+        Assert.Equal(1, GobjItems.Count)
+        BoxAnswer = "Yes"
+        Click(frm.TlbrMiddleRefresh)
+        Assert.Equal(0, GobjItems.Count)
+        Assert.Equal(2, Boxes.Count)
+        Assert.NotNull(SelectDest("Document Libraries", name))
+    End Sub
+
+    ' ---------------------------------------------------------------------------------------
+    ' 4. Add and Remove
+
+    <Fact>
+    Public Sub AddQueuesFilesFoldersAndNewLibrariesAndRemoveTakesThemOff()
+        Connect()
+        ' A file from the list, by the popup; Remove takes its row off again.
+        SelectSource(Temp)
+        Row(frm.lvwSrc, FileA).Selected = True
+        SelectDest("Document Libraries", "Shared Documents")
+        frm.MnuPopupAdd.PerformClick()
+        Assert.Equal(IO.Path.Combine(Temp, FileA), GobjItems(0).Path.Replace("\", "/"))
+        frm.lvwDest.SelectedItems.Clear()
+        Row(frm.lvwDest, FileA).Selected = True
+        Row(frm.lvwDest, FileA).Focused = True
+        Click(frm.TlbrMiddleRemove)
+        Assert.Equal(0, GobjItems.Count)
+        Assert.Null(Row(frm.lvwDest, FileA))
+        ' A folder from the tree, by the toolbar.
+        SelectSource(Temp & "/" & SubDir)
+        SelectDest("Document Libraries", "Shared Documents")
+        Click(frm.TlbrMiddleAdd)
+        Assert.Equal(IO.Path.Combine(Temp, SubDir), GobjItems(0).Path.Replace("\", "/"))
+        ' A folder on the category becomes a new library.
+        SelectSource(Temp)
+        SelectDest("Document Libraries")
+        Click(frm.TlbrMiddleAdd)
+        Assert.Equal(IO.Path.GetFileName(Temp), GobjNewLibraries(0).Name)
+        Assert.Equal(0, Boxes.Count)
+    End Sub
+
+    <Fact>
+    Public Sub AddRefusesDuplicatesAndExistingLibraryNames()
+        Connect()
+        IO.Directory.CreateDirectory(IO.Path.Combine(Temp, "Shared Documents"))
+        SelectSource(Temp)
+        Row(frm.lvwSrc, FileA).Selected = True
+        SelectDest("Document Libraries", "Shared Documents")
+        Click(frm.TlbrMiddleAdd)
+        Click(frm.TlbrMiddleAdd)
+        Assert.Equal(1, GobjItems.Count)
+        ' On the category: a folder named like an existing library, and a new library twice.
+        SelectSource(Temp)
+        Row(frm.lvwSrc, "Shared Documents").Selected = True
+        SelectDest("Document Libraries")
+        Click(frm.TlbrMiddleAdd)
+        SelectSource(Temp & "/" & SubDir)
+        SelectDest("Document Libraries")
+        Click(frm.TlbrMiddleAdd)
+        Click(frm.TlbrMiddleAdd)
+        Assert.Equal(1, GobjNewLibraries.Count)
+        Assert.Equal(3, Boxes.Count)
+        Assert.Contains("already added to the same destination", Boxes(0))
+        Assert.Contains("A library/list with name 'Shared Documents' already exists", Boxes(1))
+        Assert.Contains("already exists in the current import list", Boxes(2))
+    End Sub
+
+    ' ---------------------------------------------------------------------------------------
+    ' 5. Import
+
+    <Fact>
+    Public Sub ImportPutsQueuedFilesFoldersAndNewLibrariesInTheStore()
+        Connect()
+        SelectSource(Temp)
+        Row(frm.lvwSrc, FileA).Selected = True
+        SelectDest("Document Libraries", "Shared Documents")
+        Click(frm.TlbrMiddleAdd)
+        SelectSource(Temp & "/" & SubDir)
+        SelectDest("Document Libraries", "Shared Documents")
+        Click(frm.TlbrMiddleAdd)
+        SelectSource(Temp)
+        SelectDest("Document Libraries")
+        Click(frm.TlbrMiddleAdd)
+        WhenShown(Of frmCheckIn)(Sub(d) d.cmdOk.PerformClick())
+        Click(frm.TlbrMiddleImport)
+        Dim web As SPWeb = OpenWeb()
+        Assert.True(web.GetFile("Shared Documents/" & FileA).Exists)
+        Assert.True(web.GetFile("Shared Documents/" & SubDir & "/q1.txt").Exists)
+        Dim nl As String = IO.Path.GetFileName(Temp)
+        Assert.Equal(SPListTemplateType.DocumentLibrary, web.Lists(nl).BaseTemplate)
+        Assert.True(web.GetFile(nl & "/b.csv").Exists)
+        Assert.Contains("Import process completed", String.Join(vbLf, Boxes))
+        Assert.True(IO.File.Exists(usrImportLib.ActLogFileName))
+        ' Browse the destination: after a refresh the library lists the folder and file from the store.
+        Click(frm.TlbrMiddleRefresh)
+        SelectDest("Document Libraries", "Shared Documents")
+        Assert.Equal("Folder", Row(frm.lvwDest, SubDir).SubItems(2).Text)
+        Assert.Equal("3 KB", Row(frm.lvwDest, FileA).SubItems(1).Text)
+    End Sub
+
+    ' ---------------------------------------------------------------------------------------
+    ' 6. Create Document Library and Picture Library
+
+    <Fact>
+    Public Sub CreateLibraryMakesDocumentAndPictureLibraries()
+        Connect()
+        Dim name As String = IO.Path.GetFileName(Temp)
+        Dim templates As New List(Of String)
+        WhenShown(Of frmCreateLib)(Sub(d)
+                                       For Each t As String In d.CmbDocumentTemplates.Items
+                                           templates.Add(t)
+                                       Next
+                                       d.TxtName.Text = name & "D"
+                                       d.CmdCreate.PerformClick()
+                                   End Sub)
+        frm.MnuTlbrPopupCreateDocLIB.PerformClick()
+        WhenShown(Of frmCreateLib)(Sub(d)
+                                       d.TxtName.Text = name & "P"
+                                       d.CmdCreate.PerformClick()
+                                   End Sub)
+        SelectDest("Picture Libraries")
+        frm.MnuPopupCreatePicLIB.PerformClick()
+        Assert.True(templates.Count > 1)
+        Dim web As SPWeb = OpenWeb()
+        Assert.Equal(SPListTemplateType.DocumentLibrary, web.Lists(name & "D").BaseTemplate)
+        Assert.Equal(SPListTemplateType.PictureLibrary, web.Lists(name & "P").BaseTemplate)
+        Assert.NotNull(Child(frm.tvDestination.Nodes(0).Nodes(0).Nodes, name & "D"))
+        Assert.NotNull(Child(frm.tvDestination.Nodes(0).Nodes(1).Nodes, name & "P"))
+    End Sub
+
+    <Fact>
+    Public Sub CreateLibraryRefusesEmptyExistingAndQueuedNames()
+        Connect()
+        GobjNewLibraries.Add("Queued", Temp, SPListTemplateType.DocumentLibrary)
+        Dim count As Integer = OpenWeb().Lists.Count
+        WhenShown(Of frmCreateLib)(Sub(d)
+                                       For Each n As String In New String() {" ", "Shared Documents", "Queued"}
+                                           d.TxtName.Text = n
+                                           d.CmdCreate.PerformClick()
+                                       Next
+                                       d.CmCancel.PerformClick()
+                                   End Sub)
+        frm.MnuTlbrPopupCreateDocLIB.PerformClick()
+        Assert.Equal(3, Boxes.Count)
+        Assert.Contains("Please enter the library name", Boxes(0))
+        Assert.Contains("already in use", Boxes(1))
+        Assert.Contains("current import list", Boxes(2))
+        Assert.Equal(count, OpenWeb().Lists.Count)
+    End Sub
+
+    ' ---------------------------------------------------------------------------------------
+    ' 7. Create Site (from frmConnect)
+
+    ' Opens frmConnect, runs AAct on it with the team site selected, then cancels it.
+    Private Sub OnConnectSite(ByVal AAct As Action(Of frmConnect))
+        WhenShown(Of frmConnect)(Sub(d)
+                                     Dim vs As TreeNode = d.tvTarget.Nodes(0).Nodes(0)
+                                     vs.Expand()
+                                     d.tvTarget.SelectedNode = vs.Nodes(0)
+                                     AAct(d)
+                                     d.cmdCancel.PerformClick()
+                                 End Sub, Function(d) Activated(d) AndAlso d.tvTarget.Nodes(0).Nodes(0).Tag IsNot Nothing)
+        Click(frm.TlbrMiddleConnect)
+    End Sub
+
+    <Fact>
+    Public Sub CreateSiteMakesDocumentWorkspaceAndMeetingWorkspaceUnderIt()
+        Dim name As String = IO.Path.GetFileName(Temp)
+        OnConnectSite(Sub(c)
+                          WhenShown(Of frmCreateSite)(Sub(d)
+                                                          d.txtSiteTitle.Text = "Docs " & name
+                                                          d.txtSitename.Text = name & "d"
+                                                          d.cmbTemplate.SelectedIndex = 2
+                                                          d.cmdCreate.PerformClick()
+                                                      End Sub)
+                          c.cmdCreate.PerformClick()
+                          ' The new workspace under the site; meeting workspaces are offered there.
+                          c.tvTarget.SelectedNode.Expand()
+                          For Each n As TreeNode In c.tvTarget.SelectedNode.Nodes
+                              If CStr(n.Tag).EndsWith("/" & name & "d") Then c.tvTarget.SelectedNode = n : Exit For
+                          Next
+                          WhenShown(Of frmCreateSite)(Sub(d)
+                                                          d.txtSiteTitle.Text = "Meeting " & name
+                                                          d.txtSitename.Text = name & "m"
+                                                          d.cmbTemplate.SelectedIndex = 3
+                                                          d.cmdCreate.PerformClick()
+                                                      End Sub)
+                          c.cmdCreate.PerformClick()
+                      End Sub)
+        Assert.True(2 = Boxes.FindAll(Function(b) b.Contains("Site created successfully")).Count, String.Join(vbLf, Boxes))
+        Dim ws As SPWeb = New SPSite(Url & name & "d").OpenWeb()
+        Assert.Equal("Docs " & name, ws.Title)
+        Assert.Equal(2, ws.Configuration)
+        Dim found As String = ""
+        For Each w As SPWeb In ws.Webs
+            found &= w.Url & "|" & w.WebTemplate & ";"
+        Next
+        Assert.Contains(name & "m|MPS", found)
+    End Sub
+
+    <Fact>
+    Public Sub CreateSiteRefusesEmptyBadAndExistingNames()
+        Dim taken As String = IO.Path.GetFileName(Temp)
+        OpenWeb().Webs.Add(taken, "Taken", "", 1033, New SPSite(Url).GetWebTemplates(1033)(1), False, False)
+        OnConnectSite(Sub(c)
+                          WhenShown(Of frmCreateSite)(Sub(d)
+                                                          d.cmbTemplate.SelectedIndex = 1
+                                                          d.txtSiteTitle.Text = "T"
+                                                          For Each n As String In New String() {"", "a#b", ".a", taken}
+                                                              d.txtSitename.Text = n
+                                                              d.cmdCreate.PerformClick()
+                                                          Next
+                                                          d.cmdCancel.PerformClick()
+                                                      End Sub)
+                          c.cmdCreate.PerformClick()
+                      End Sub)
+        Assert.Equal(4, Boxes.Count)
+        Assert.Contains("Please enter the site name", Boxes(0))
+        Assert.Contains("not valid", Boxes(1))
+        Assert.Contains("period", Boxes(2))
+        Assert.Contains("already in use", Boxes(3))
+    End Sub
+
+    ' ---------------------------------------------------------------------------------------
+    ' 8. Manage permissions
+
+    <Fact>
+    Public Sub ManageSitePermissionsAddsUserSiteGroupAndCrossSiteGroup()
+        Connect()
+        Dim name As String = IO.Path.GetFileName(Temp)
+        Dim listed As New List(Of String)
+        WhenShown(Of frmMngPermission)(Sub(d)
+                                           For Each li As ListViewItem In d.Lview.Items
+                                               listed.Add(li.Text)
+                                           Next
+                                           WhenShown(Of frmCreateUsers)(Sub(u)
+                                                                            u.txtUsername.Text = "DOMAIN\" & name
+                                                                            Row(u.Lview, "Reader").Checked = True
+                                                                            u.cmdAdduser.PerformClick()
+                                                                        End Sub)
+                                           d.cmdAdduser.PerformClick()
+                                           WhenShown(Of frmCreateUsers)(Sub(u)
+                                                                            u.txtUsername.Text = name & "x"
+                                                                            Row(u.Lview, "Contributor").Checked = True
+                                                                            u.cmdAdduser.PerformClick()
+                                                                        End Sub)
+                                           d.cmdAdduser.PerformClick()
+                                           WhenShown(Of frmNewsitegrp)(Sub(g)
+                                                                           g.txtSitegroupname.Text = name & "g"
+                                                                           g.Ch_vp.Checked = True
+                                                                           g.cmdCreate.PerformClick()
+                                                                       End Sub)
+                                           d.cmdNewsitegrp.PerformClick()
+                                           For Each li As ListViewItem In d.Lview.Items
+                                               listed.Add(li.Text)
+                                           Next
+                                           d.cmdCancel.PerformClick()
+                                       End Sub)
+        frm.MnuTlbrPopupManageSitePerm.PerformClick()
+        Assert.Contains("root", listed)
+        Assert.Contains(name, listed)
+        Assert.Contains(name & "g", listed)
+        Dim web As SPWeb = OpenWeb()
+        Assert.Equal(name, web.Roles("Reader").Users("DOMAIN\" & name).Name)
+        Assert.Equal(name & "x", web.SiteGroups(name & "x").Name)
+        Assert.NotNull(web.Roles(name & "g"))
+    End Sub
+
+    <Fact>
+    Public Sub ManageLibraryPermissionsAddsASiteGroupToTheLibrary()
+        Connect()
+        SelectDest("Document Libraries", "Shared Documents")
+        WhenShown(Of frmMngPermission)(Sub(d)
+                                           WhenShown(Of frmCreateUsers)(Sub(u)
+                                                                            u.txtUsername.Text = "Reader"
+                                                                            Row(u.Lview, "Manage Lists").Checked = True
+                                                                            u.cmdAdduser.PerformClick()
+                                                                        End Sub)
+                                           d.cmdAdduser.PerformClick()
+                                           d.cmdCancel.PerformClick()
+                                       End Sub)
+        frm.MnuPopupManageListPerm.PerformClick()
+        Dim web As SPWeb = OpenWeb()
+        Assert.Equal(SPRights.ManageLists, web.Lists("Shared Documents").Permissions(web.Roles("Reader")).PermissionMask)
+    End Sub
+
+    <Fact>
+    Public Sub NewSiteGroupRefusesEmptyBadAndExistingNames()
+        Connect()
+        Dim count As Integer = OpenWeb().Roles.Count
+        WhenShown(Of frmMngPermission)(Sub(d)
+                                           WhenShown(Of frmNewsitegrp)(Sub(g)
+                                                                           g.Ch_vp.Checked = True
+                                                                           For Each n As String In New String() {"", "a;b", "reader"}
+                                                                               g.txtSitegroupname.Text = n
+                                                                               g.cmdCreate.PerformClick()
+                                                                           Next
+                                                                           g.cmdCancel.PerformClick()
+                                                                       End Sub)
+                                           d.cmdNewsitegrp.PerformClick()
+                                           d.cmdCancel.PerformClick()
+                                       End Sub)
+        frm.MnuTlbrPopupManageSitePerm.PerformClick()
+        Assert.Equal(3, Boxes.Count)
+        Assert.Contains("Please enter the name", Boxes(0))
+        Assert.Contains("not valid", Boxes(1))
+        Assert.Contains("already exists", Boxes(2))
+        Assert.Equal(count, OpenWeb().Roles.Count)
+    End Sub
+
+    ' ---------------------------------------------------------------------------------------
+    ' 9. View Columns
+
+    <Fact>
+    Public Sub ViewColumnsListsTheLibrarysOwnColumns()
+        Dim name As String = IO.Path.GetFileName(Temp)
+        OpenWeb().Lists("Shared Documents").Fields.Add(name, SPFieldType.Number, True)
+        Connect()
+        SelectDest("Document Libraries", "Shared Documents")
+        Dim cols As New List(Of String)
+        WhenShown(Of frmshowColumndetails)(Sub(d)
+                                               For Each li As ListViewItem In d.ListView1.Items
+                                                   cols.Add(li.Text & "|" & li.SubItems(1).Text & "|" & li.SubItems(2).Text)
+                                               Next
+                                               d.cmdClose.PerformClick()
+                                           End Sub)
+        frm.MnuTlbrPopupViewColumns.PerformClick()
+        Assert.Contains(name & "|Number|True", cols)
+    End Sub
+
+    ' ---------------------------------------------------------------------------------------
+    ' 10. About, Help, Exit
+
+    <Fact>
+    Public Sub AboutShowsTheLicenceAndActivateIsRefused()
+        Dim texts As New List(Of String)
+        WhenShown(Of frmAbout)(Sub(d)
+                                   texts.Add(d.TxtLicense.Text)
+                                   d.CmdRegister.PerformClick()
+                                   texts.Add(d.TxtLicense.Text)
+                                   d.CmdClose.PerformClick()
+                               End Sub)
+        Try
+            frm.MnuHelpAbout.PerformClick()
+        Finally
+            StartBehindLicence().Dispose()
+        End Try
+        Assert.Contains("License Type:", texts(0))
+        Assert.Contains("Unable to retrieve license information", texts(1))
+    End Sub
+
+    <Fact>
+    Public Sub HelpWithoutAViewerSaysSo()
+        frm.MnuHelpHelpTopics.PerformClick()
+        Assert.Equal(New String() {"DocKIT: Unable to load help file."}, Boxes.ToArray)
+    End Sub
+
+    <Fact>
+    Public Sub ExitAsksOnlyWhileItemsAreQueued()
+        GobjItems.Add(Temp, "Shared Documents", "Shared Documents")
+        BoxAnswer = "No"
+        frm.MnuFileExit.PerformClick()
+        Assert.True(frm.Visible)
+        BoxAnswer = "Yes"
+        frm.MnuFileExit.PerformClick()
+        Assert.False(frm.Visible)
+        Assert.Equal(2, Boxes.Count)
+        Assert.Contains("Do you want to close", Boxes(1))
+    End Sub
+
+End Class
