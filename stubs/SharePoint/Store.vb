@@ -229,6 +229,8 @@ Friend NotInheritable Class Store
         Dim Root As XElement = Site.Element("web")
         Root.SetAttributeValue("area", "1")
         Root.SetAttributeValue("title", "Portal Home")
+        Root.SetAttributeValue("template", "SPS")
+        Root.SetAttributeValue("templateId", 20)
         For Each Name As String In New String() {"Topics", "News", "Sites"}
             Dim Area As XElement = NewWeb("/" & Name, Name, "", "SPSTOC", 21, 0, 1033)
             Area.SetAttributeValue("area", "1")
