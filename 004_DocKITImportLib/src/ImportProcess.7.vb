@@ -202,6 +202,9 @@ ErrHand:
         objDbConn = OpenConnection(Str_DbName)
 4:      _SPWeb = New SPSite(Str_SiteUrl).OpenWeb
         If (Bln_IsSchExe = False) Then
+            ' The window is made on this thread before the worker starts, so the worker's updates
+            ' (and its Close) go through Invoke and reach it inside ShowDialog.
+            Dim LHwnd As IntPtr = frmImporting.DefInstance.Handle
 5:          thdImport = New Thread(AddressOf RunImport)
 6:          thdImport.Start()
 7:          frmImporting.DefInstance.ShowDialog()

@@ -115,6 +115,8 @@ Public Class PortalAreaTests
         Dim rights As Dictionary(Of String, PortalRight) = AreaRights("Sites")
         Assert.Equal(PortalRight.ViewArea Or PortalRight.ViewPages Or PortalRight.AddListItems Or PortalRight.EditListItems, rights(Environment.MachineName & "\" & Environment.UserName))
         Assert.Equal(PortalRight.ViewArea Or PortalRight.ViewPages, rights("Everyone"))
+        ' The activity log reports each grant.
+        Assert.Matches("<TD>Everyone</TD>\s*<TD><Font Class='Done'>ViewArea, ViewPages</Font></TD>", IO.File.ReadAllText(usrImportLib.ActLogFileName))
     End Sub
 
 End Class
