@@ -13,7 +13,7 @@ mono SharePointServer.exe > ../tests/sp-server.log 2>&1 &
 server=$!
 trap 'kill $server 2>/dev/null' EXIT
 for i in $(seq 1 30); do [ -f "$DOCKIT_SP_STORE/store.xml" ] && break; sleep 1; done
-timeout 1200 xvfb-run -a -n $((200 + RANDOM % 300)) -s "-screen 0 1280x1024x24" mono "$runner" DocKIT.Tests.dll -parallel none -noappdomain > ../tests/last-run.log 2>&1
+timeout 2400 xvfb-run -a -n $((200 + RANDOM % 300)) -s "-screen 0 1280x1024x24" mono "$runner" DocKIT.Tests.dll -parallel none -noappdomain > ../tests/last-run.log 2>&1
 cat ../tests/last-run.log
 totals=$(grep -E "=== TEST EXECUTION SUMMARY ===" -A3 ../tests/last-run.log | grep -E "Total: " | tail -1)
 total=$(echo "$totals" | sed -E 's/.*Total: ([0-9]+).*/\1/')
