@@ -150,16 +150,23 @@ Public MustInherit Class MainWindowDriver
         Return Nothing
     End Function
 
-    ' Connect: frmConnect lists the farm's virtual server and its site collection; the team site
-    ' is picked and OK fills the destination tree.
-    Protected Sub Connect()
+    ' Opens frmConnect from the toolbar; once it lists the farm's virtual server, expands that server
+    ' and runs AAct on the dialog and the server's node.
+    Protected Sub OnConnect(ByVal AAct As Action(Of frmConnect, TreeNode))
         WhenShown(Of frmConnect)(Sub(d)
                                      Dim vs As TreeNode = d.tvTarget.Nodes(0).Nodes(0)
                                      vs.Expand()
-                                     d.tvTarget.SelectedNode = vs.Nodes(0)
-                                     d.cmdOk.PerformClick()
+                                     AAct(d, vs)
                                  End Sub, Function(d) Activated(d) AndAlso d.tvTarget.Nodes(0).Nodes(0).Tag IsNot Nothing)
         Click(frm.TlbrMiddleConnect)
+    End Sub
+
+    ' Connect: the team site, the server's first site collection, is picked and OK fills the destination tree.
+    Protected Sub Connect()
+        OnConnect(Sub(d, vs)
+                      d.tvTarget.SelectedNode = vs.Nodes(0)
+                      d.cmdOk.PerformClick()
+                  End Sub)
     End Sub
 
     ' Selects the source folder APath: My Computer, the drive "/:", then each folder.

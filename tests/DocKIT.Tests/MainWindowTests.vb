@@ -225,14 +225,11 @@ Public Class MainWindowTests
 
     ' Opens frmConnect, runs AAct on it with the team site selected, then cancels it.
     Private Sub OnConnectSite(ByVal AAct As Action(Of frmConnect))
-        WhenShown(Of frmConnect)(Sub(d)
-                                     Dim vs As TreeNode = d.tvTarget.Nodes(0).Nodes(0)
-                                     vs.Expand()
-                                     d.tvTarget.SelectedNode = vs.Nodes(0)
-                                     AAct(d)
-                                     d.cmdCancel.PerformClick()
-                                 End Sub, Function(d) Activated(d) AndAlso d.tvTarget.Nodes(0).Nodes(0).Tag IsNot Nothing)
-        Click(frm.TlbrMiddleConnect)
+        OnConnect(Sub(d, vs)
+                      d.tvTarget.SelectedNode = vs.Nodes(0)
+                      AAct(d)
+                      d.cmdCancel.PerformClick()
+                  End Sub)
     End Sub
 
     <Fact>

@@ -18,14 +18,11 @@ Public Class PortalAreaTests
 
     ' Connect to the portal's area ATitle: machine, portal virtual server, Portal Home, the area.
     Private Sub ConnectToArea(ByVal ATitle As String)
-        WhenShown(Of frmConnect)(Sub(d)
-                                     Dim vs As TreeNode = d.tvTarget.Nodes(0).Nodes(0)
-                                     vs.Expand()
-                                     vs.Nodes(0).Expand()
-                                     d.tvTarget.SelectedNode = Child(vs.Nodes(0).Nodes, ATitle)
-                                     d.cmdOk.PerformClick()
-                                 End Sub, Function(d) Activated(d) AndAlso d.tvTarget.Nodes(0).Nodes(0).Tag IsNot Nothing)
-        Click(frm.TlbrMiddleConnect)
+        OnConnect(Sub(d, vs)
+                      vs.Nodes(0).Expand()
+                      d.tvTarget.SelectedNode = Child(vs.Nodes(0).Nodes, ATitle)
+                      d.cmdOk.PerformClick()
+                  End Sub)
     End Sub
 
     ' The area's permissions as the portal keeps them: login and rights.
@@ -44,16 +41,13 @@ Public Class PortalAreaTests
     <Fact>
     Public Sub ConnectListsThePortalsAreasAndOpensOne()
         Dim areas As New List(Of String)
-        WhenShown(Of frmConnect)(Sub(d)
-                                     Dim vs As TreeNode = d.tvTarget.Nodes(0).Nodes(0)
-                                     vs.Expand()
-                                     vs.Nodes(0).Expand()
-                                     For Each n As TreeNode In vs.Nodes(0).Nodes
-                                         areas.Add(n.Text)
-                                     Next
-                                     d.cmdCancel.PerformClick()
-                                 End Sub, Function(d) Activated(d) AndAlso d.tvTarget.Nodes(0).Nodes(0).Tag IsNot Nothing)
-        Click(frm.TlbrMiddleConnect)
+        OnConnect(Sub(d, vs)
+                      vs.Nodes(0).Expand()
+                      For Each n As TreeNode In vs.Nodes(0).Nodes
+                          areas.Add(n.Text)
+                      Next
+                      d.cmdCancel.PerformClick()
+                  End Sub)
         Assert.Equal(New String() {"News", "Sites", "Topics"}, areas.ToArray)
         ConnectToArea("Topics")
         Assert.True(GBln_IsArea)
