@@ -633,7 +633,7 @@ PROC_ERR:
   Private Sub ShowHelp()
     On Error GoTo PROC_ERR
     If File.Exists(ThisApp.Path & "dockitv7.chm") Then
-      System.Diagnostics.Process.Start(ThisApp.Path & "dockitv7.chm")
+      OpenDocument(ThisApp.Path & "dockitv7.chm")
     Else
       ShowMsg("Unable to load help file.", ThisApp.ShortName, MessageBoxIcon.Information)
     End If
@@ -1159,7 +1159,7 @@ PROC_ERR:
 
     Cursor.Current = Cursors.Default
     Functions.ShowMsg("Import process completed. Created Activity Log in " & Quotes(usrImportLib.ActLogFileName.Trim), "Import", MessageBoxIcon.Information)
-    System.Diagnostics.Process.Start(usrImportLib.ActLogFileName())
+    OpenDocument(usrImportLib.ActLogFileName())
 
     ' A full version reconnects after import, which clears the queues. Any other version clears
     ' the queues and closes the main window.
@@ -1595,8 +1595,8 @@ L1:       Me.UpdateProgressBar()
     ACurLv = New ListViewItem(AStrFN, 16)
     ' The size and type columns are copied from the source row. The empty column and then the path
     ' keep the path at SubItems(4), as for folders.
-    ACurLv.SubItems.Add(LvItemSrc.SubItems(1))
-    ACurLv.SubItems.Add(LvItemSrc.SubItems(2))
+    ACurLv.SubItems.Add(LvItemSrc.SubItems(1).Text)
+    ACurLv.SubItems.Add(LvItemSrc.SubItems(2).Text)
     ACurLv.SubItems.Add("")
     ACurLv.SubItems.Add(AStrFileName)
     ACurLv.Tag = "Files" & AStrFileName

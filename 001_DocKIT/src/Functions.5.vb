@@ -181,6 +181,14 @@ Err_Handler:
         If IsNothing(AStrTitle) Then AStrTitle = ThisApp.ShortName
         Return MessageBox.Show(AInfo, AStrTitle, MessageBoxButtons.YesNo, MessageBoxIcon.Question, ADefaultButton)
     End Function
+    Public Sub OpenDocument(ByVal AStrPath As String)
+        'Opens a file or URL with its program: the desktop's opener on Unix, the shell on Windows
+        If Environment.OSVersion.Platform = PlatformID.Unix Then
+            System.Diagnostics.Process.Start("xdg-open", DblQuotes(AStrPath.Replace("\", "/")))
+        Else
+            System.Diagnostics.Process.Start(AStrPath)
+        End If
+    End Sub
     Public Function IsDoc_PicLibrary(ByVal AStrLibType As String, ByVal List As SPList) As Boolean
         If AStrLibType = "DoLib" Then
             If List.BaseTemplate = SPListTemplateType.ListTemplateCatalog Or List.BaseTemplate = SPListTemplateType.WebPartCatalog _

@@ -25,7 +25,7 @@ Public Class frmAbout
 
     Private Sub CmdUpgrade_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles CmdUpgrade.Click
         ' The URL comes from Tag, which the license branches below may overwrite.
-        System.Diagnostics.Process.Start(CmdUpgrade.Tag)
+        Functions.OpenDocument(CmdUpgrade.Tag)
     End Sub
 
     Private Sub CmdLicence_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles CmdLicence.Click

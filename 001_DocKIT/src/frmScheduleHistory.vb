@@ -37,7 +37,7 @@ Public Class frmScheduleHistory
                 Exit Sub
             End If
             System.Windows.Forms.Cursor.Current = Cursors.WaitCursor
-            Process.Start(AstrFileName) 'if file is word, use word for viewing instead of IE
+            Functions.OpenDocument(AstrFileName) 'if file is word, use word for viewing instead of IE
             System.Windows.Forms.Cursor.Current = Cursors.Default
         End With
     End Sub
@@ -214,7 +214,7 @@ LoadFields_Err:
             Exit Sub
         End If
         System.Windows.Forms.Cursor.Current = Cursors.WaitCursor
-        Process.Start(AstrFileName)
+        Functions.OpenDocument(AstrFileName)
         System.Windows.Forms.Cursor.Current = Cursors.Default
     End Sub
 

@@ -56,8 +56,12 @@ End Class
 Public Class SPUser
     Inherits SPMember
 
-    Friend Sub New(ByVal Id As String)
+    ' The web whose site groups the user was read from (Nothing: the site collection's top web).
+    Private m_WebId As String
+
+    Friend Sub New(ByVal Id As String, Optional ByVal WebId As String = Nothing)
         m_Id = Id
+        m_WebId = WebId
     End Sub
 
     Private ReadOnly Property E() As XElement
@@ -95,7 +99,7 @@ Public Class SPUser
 
     Public ReadOnly Property Roles() As SPRoleCollection
         Get
-            Return SPRoleCollection.Holding(E.Parent, m_Id)
+            Return SPRoleCollection.Holding(E.Parent, m_WebId, m_Id)
         End Get
     End Property
 
@@ -103,13 +107,21 @@ Public Class SPUser
         Store.Save()
     End Sub
 
+    Public Overrides Function ToString() As String
+        Return Name
+    End Function
+
 End Class
 
 Public Class SPGroup
     Inherits SPMember
 
-    Friend Sub New(ByVal Id As String)
+    ' The web whose site groups the group was read from (Nothing: the site collection's top web).
+    Private m_WebId As String
+
+    Friend Sub New(ByVal Id As String, Optional ByVal WebId As String = Nothing)
         m_Id = Id
+        m_WebId = WebId
     End Sub
 
     Private ReadOnly Property E() As XElement
@@ -132,7 +144,7 @@ Public Class SPGroup
 
     Public ReadOnly Property Roles() As SPRoleCollection
         Get
-            Return SPRoleCollection.Holding(E.Parent, m_Id)
+            Return SPRoleCollection.Holding(E.Parent, m_WebId, m_Id)
         End Get
     End Property
 
@@ -181,7 +193,7 @@ Public Class SPRole
         Get
             Dim Site As XElement = E.Ancestors("site").First()
             Dim Ids As IEnumerable(Of String) = E.Elements("member").Select(Function(M) M.@id)
-            Return New SPUserCollection(Site.@id, Site.Elements("user").Where(Function(U) Ids.Contains(U.@id)).Select(Function(U) U.@id).ToList())
+            Return New SPUserCollection(Site.@id, Site.Elements("user").Where(Function(U) Ids.Contains(U.@id)).Select(Function(U) U.@id).ToList(), E.Parent.@id)
         End Get
     End Property
 
@@ -207,10 +219,12 @@ Public Class SPUserCollection
 
     Private m_SiteId As String
     Private m_Ids As List(Of String)
+    Private m_WebId As String
 
-    Friend Sub New(ByVal SiteId As String, ByVal Ids As List(Of String))
+    Friend Sub New(ByVal SiteId As String, ByVal Ids As List(Of String), ByVal WebId As String)
         m_SiteId = SiteId
         m_Ids = Ids
+        m_WebId = WebId
     End Sub
 
     Private Function Users() As IEnumerable(Of XElement)
@@ -224,7 +238,7 @@ Public Class SPUserCollection
     End Property
 
     Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
-        Return Users().Select(Function(U) New SPUser(U.@id)).ToList().GetEnumerator()
+        Return Users().Select(Function(U) New SPUser(U.@id, m_WebId)).ToList().GetEnumerator()
     End Function
 
     Default Public ReadOnly Property Item(ByVal LoginName As String) As SPUser
@@ -243,7 +257,7 @@ Public Class SPUserCollection
 
     Private Function Found(ByVal User As XElement) As SPUser
         If User Is Nothing Then Throw New SPException("User cannot be found.")
-        Return New SPUser(User.@id)
+        Return New SPUser(User.@id, m_WebId)
     End Function
 
 End Class
@@ -258,10 +272,11 @@ Public Class SPRoleCollection
         m_WebId = WebId
     End Sub
 
-    ' The roles anywhere in the site collection that hold the member.
-    Friend Shared Function Holding(ByVal Site As XElement, ByVal MemberId As String) As SPRoleCollection
+    ' The site groups of the web (Nothing: the site collection's top web) that hold the member.
+    Friend Shared Function Holding(ByVal Site As XElement, ByVal WebId As String, ByVal MemberId As String) As SPRoleCollection
         Dim Roles As New SPRoleCollection(Nothing)
-        Roles.m_Ids = Site.Descendants("role").Where(Function(R) R.Elements("member").Any(Function(M) M.@id = MemberId)).Select(Function(R) R.@id).ToList()
+        Dim Web As XElement = If(WebId Is Nothing, Site.Element("web"), Store.Find("web", WebId))
+        Roles.m_Ids = Web.Elements("role").Where(Function(R) R.Elements("member").Any(Function(M) M.@id = MemberId)).Select(Function(R) R.@id).ToList()
         Return Roles
     End Function
 
@@ -302,9 +317,11 @@ Public Class SPGroupCollection
     Implements IEnumerable
 
     Private m_SiteId As String
+    Private m_WebId As String
 
-    Friend Sub New(ByVal SiteId As String)
+    Friend Sub New(ByVal SiteId As String, ByVal WebId As String)
         m_SiteId = SiteId
+        m_WebId = WebId
     End Sub
 
     Private Function Groups() As IEnumerable(Of XElement)
@@ -318,14 +335,14 @@ Public Class SPGroupCollection
     End Property
 
     Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
-        Return Groups().Select(Function(G) New SPGroup(G.@id)).ToList().GetEnumerator()
+        Return Groups().Select(Function(G) New SPGroup(G.@id, m_WebId)).ToList().GetEnumerator()
     End Function
 
     Default Public ReadOnly Property Item(ByVal StrName As String) As SPGroup
         Get
             Dim Group As XElement = Groups().FirstOrDefault(Function(G) String.Equals(G.@name, StrName, StringComparison.OrdinalIgnoreCase))
             If Group Is Nothing Then Throw New SPException("The group " & StrName & " cannot be found.")
-            Return New SPGroup(Group.@id)
+            Return New SPGroup(Group.@id, m_WebId)
         End Get
     End Property
 

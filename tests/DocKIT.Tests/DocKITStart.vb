@@ -24,6 +24,8 @@ Public Module DocKITStart
         ThisApp.LogFile = ThisApp.LogPath & "DocKITErrorLog.txt"
         Dim startup As Type = GetType(FrmMain).Assembly.GetType("DocKIT.modStartup")
         blnIsSPS = CBool(startup.GetMethod("IsSPS", BindingFlags.NonPublic Or BindingFlags.Static).Invoke(Nothing, Nothing))
+        ' Main logs the start, which makes the log folder the import copies its logo into.
+        LogAppStatus(True)
         Functions.objFso = CreateObject("Scripting.FileSystemObject")
         ' A new process starts with nothing queued; tests before this one may have left items.
         Functions.GobjItems.Clear()

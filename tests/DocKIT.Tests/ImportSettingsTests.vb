@@ -286,7 +286,7 @@ Public Class ImportSettingsTests
     <Fact>
     Public Sub PermissionMapping_LibraryDefaults_GiveTheOwnerARight()
         Dim file As String = MakeFile("p.txt")
-        Dim rows As Integer
+        Dim rows As Integer, saved As Boolean
         OnForm(Of frmCheckIn)(Sub(f)
                                   f.optLib.PerformClick()
                                   Ctl(f, "cmdPermissions").PerformClick()
@@ -295,10 +295,11 @@ Public Class ImportSettingsTests
         OnForm(Of frmmapping)(Sub(f)
                                   rows = f.vsRights.Rows - 1
                                   f.cmdSave.PerformClick()
+                                  saved = Bln_ListPermSaved
                               End Sub)
         Import(file)
         Assert.True(rows > 0)
-        Assert.True(Bln_ListPermSaved)
+        Assert.True(saved)
         Dim members As New List(Of String)
         For Each perm As SPPermission In Web.Lists("Shared Documents").Permissions
             If TypeOf perm.Member Is SPUser Then members.Add(CType(perm.Member, SPUser).LoginName)

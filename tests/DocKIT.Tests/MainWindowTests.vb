@@ -89,9 +89,15 @@ Public Class MainWindowTests
         ' A file from the list, by the popup; Remove takes its row off again.
         SelectSource(Temp)
         Row(frm.lvwSrc, FileA).Selected = True
+        Dim cells As String = Row(frm.lvwSrc, FileA).SubItems(1).Text & "|" & Row(frm.lvwSrc, FileA).SubItems(2).Text
         SelectDest("Document Libraries", "Shared Documents")
         frm.MnuPopupAdd.PerformClick()
         Assert.Equal(IO.Path.Combine(Temp, FileA), GobjItems(0).Path.Replace("\", "/"))
+        ' The source row keeps its size and type cells, in its own line, and the queued row shows them too.
+        Dim src As ListViewItem = Row(frm.lvwSrc, FileA)
+        Assert.Equal(cells, src.SubItems(1).Text & "|" & src.SubItems(2).Text)
+        Assert.Equal(src.Bounds.Y, src.SubItems(1).Bounds.Y)
+        Assert.Equal(cells, Row(frm.lvwDest, FileA).SubItems(1).Text & "|" & Row(frm.lvwDest, FileA).SubItems(2).Text)
         frm.lvwDest.SelectedItems.Clear()
         Row(frm.lvwDest, FileA).Selected = True
         Row(frm.lvwDest, FileA).Focused = True
@@ -163,8 +169,9 @@ Public Class MainWindowTests
         Assert.True(web.GetFile(nl & "/b.csv").Exists)
         Assert.Contains("Import process completed", String.Join(vbLf, Boxes))
         Assert.True(IO.File.Exists(usrImportLib.ActLogFileName))
-        ' Browse the destination: after a refresh the library lists the folder and file from the store.
-        Click(frm.TlbrMiddleRefresh)
+        ' A full licence reconnects once the activity log is handed on: the queue is empty and the
+        ' library lists the folder and file from the store.
+        Assert.Equal(0, GobjItems.Count + GobjNewLibraries.Count + GobjDistinctLibraries.Count)
         SelectDest("Document Libraries", "Shared Documents")
         Assert.Equal("Folder", Row(frm.lvwDest, SubDir).SubItems(2).Text)
         Assert.Equal("3 KB", Row(frm.lvwDest, FileA).SubItems(1).Text)
@@ -297,7 +304,10 @@ Public Class MainWindowTests
     Public Sub ManageSitePermissionsAddsUserSiteGroupAndCrossSiteGroup()
         Connect()
         Dim name As String = IO.Path.GetFileName(Temp)
+        ' A sub-web with site groups of its own: the site's users keep only the site's groups.
+        OpenWeb().Webs.Add(name & "u", "U", "", 1033, New SPSite(Url).GetWebTemplates(1033)(1), True, False)
         Dim listed As New List(Of String)
+        Dim rootRoles As String = "", owner As String = ""
         WhenShown(Of frmMngPermission)(Sub(d)
                                            For Each li As ListViewItem In d.Lview.Items
                                                listed.Add(li.Text)
@@ -323,12 +333,16 @@ Public Class MainWindowTests
                                            For Each li As ListViewItem In d.Lview.Items
                                                listed.Add(li.Text)
                                            Next
+                                           rootRoles = Row(d.Lview, "root").SubItems(2).Text
+                                           owner = Row(d.Lview, name & "x").SubItems(1).Text
                                            d.cmdCancel.PerformClick()
                                        End Sub)
         frm.MnuTlbrPopupManageSitePerm.PerformClick()
         Assert.Contains("root", listed)
         Assert.Contains(name, listed)
         Assert.Contains(name & "g", listed)
+        Assert.Equal("Administrator", rootRoles)
+        Assert.Equal("root", owner)
         Dim web As SPWeb = OpenWeb()
         Assert.Equal(name, web.Roles("Reader").Users("DOMAIN\" & name).Name)
         Assert.Equal(name & "x", web.SiteGroups(name & "x").Name)
@@ -419,9 +433,10 @@ Public Class MainWindowTests
     End Sub
 
     <Fact>
-    Public Sub HelpWithoutAViewerSaysSo()
+    Public Sub HelpHandsTheHelpFileToTheOpener()
+        ' A failed open, or a missing help file, says "Unable to load help file."
         frm.MnuHelpHelpTopics.PerformClick()
-        Assert.Equal(New String() {"DocKIT: Unable to load help file."}, Boxes.ToArray)
+        Assert.Empty(Boxes)
     End Sub
 
     <Fact>
