@@ -24,6 +24,7 @@ Public Class FileIcons
     End Structure
     Private Declare Function SHGetFileInfo Lib "shell32.dll" Alias "SHGetFileInfo" (ByVal pszPath As String, _
     ByVal dwFileAttributes As Int32, ByRef psfi As SHIconInfo, ByVal cbFileInfo As Int32, ByVal uFlags As Int32) As IntPtr
+    Private Declare Function DestroyIcon Lib "user32.dll" Alias "DestroyIcon" (ByVal hIcon As IntPtr) As Boolean
 
     Private Function GetIcon(ByVal Filename As String) As System.Drawing.Icon
         'Used to get a reference to the file icon (small)
@@ -33,7 +34,10 @@ Public Class FileIcons
 
         Try
             hImg = SHGetFileInfo(Filename, 0, objSHIconInfo, System.Runtime.InteropServices.Marshal.SizeOf(objSHIconInfo), SHGFI_ICON Or SHGFI_SMALLICON)
-            objIcon = System.Drawing.Icon.FromHandle(objSHIconInfo.hIcon)
+            Dim objShellIcon As System.Drawing.Icon = System.Drawing.Icon.FromHandle(objSHIconInfo.hIcon)
+            objIcon = CType(objShellIcon.Clone(), System.Drawing.Icon)
+            objShellIcon.Dispose()
+            DestroyIcon(objSHIconInfo.hIcon)
         Catch ex As DllNotFoundException
             ' No shell32 (Mono off Windows): the runtime's icon for the file.
             objIcon = System.Drawing.Icon.ExtractAssociatedIcon(Filename)
@@ -63,6 +67,7 @@ Public Class FileIcons
         Dim blnFolder As Boolean = False
         Dim blnSharePoint As Boolean
         Dim strDocs As String = ""
+        Dim objIcon As System.Drawing.Icon
 
         On Error GoTo ErrorHandler
         ' ADestNode must sit in a TreeView that has a parent control.
@@ -132,7 +137,9 @@ Public Class FileIcons
 18:                 intIconPos = colIconInfo(objFSOFile.Extension.ToLower)
 
                     If intIconPos = -1 Then
-19:                     frmMan.imgTop.Images.Add(GetIcon(objFSOFile.FullName))
+19:                     objIcon = GetIcon(objFSOFile.FullName)
+                        frmMan.imgTop.Images.Add(objIcon)
+                        objIcon.Dispose()
 20:                     colIconInfo.Add(colIconInfo.Count + 1, objFSOFile.Extension.ToLower, Nothing, Nothing)
 21:                     intIconPos = colIconInfo(objFSOFile.Extension.ToLower)
                     End If
@@ -172,6 +179,7 @@ ErrorHandler:
                 Resume Next
             Case Else
                 Log_Error(Name, System.Reflection.MethodBase.GetCurrentMethod.Name, Err.Erl, Err.Number, Err.Description, "")
+                frmMan.ResetStatusBar()
         End Select
 
     End Sub
