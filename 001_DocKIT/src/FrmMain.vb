@@ -730,7 +730,8 @@ PROC_ERR:
     GobjNewLibraries.Clear()
     GobjDistinctLibraries.Clear()
     ' The site's 24-hour time setting is read once per connection and kept for later use.
-    Dim objWeb As SPWeb = New SPSite(GStrUrl).OpenWeb()
+    Dim objSite As SPSite = New SPSite(GStrUrl)
+    Dim objWeb As SPWeb = objSite.OpenWeb()
     GBlnIsTimein24Hrs = objWeb.RegionalSettings.Time24
     Dim Root As TreeNode = Me.tvDestination.Nodes.Add(Me.txtServerName.Tag)
     Root.ImageIndex = IIf(ImageIndex = 9, 5, ImageIndex)
@@ -738,6 +739,7 @@ PROC_ERR:
     Root.Tag = "Top"
     objWeb.Close()
     objWeb = Nothing
+    objSite.Dispose()
     Me.tvDestination.SelectedNode = Root
     AddDocAndPictLib(Root, Me.lvwDest, True)
     Root.Expand()
@@ -937,8 +939,8 @@ PROC_ERR:
     Dim ASiteObj As SPWeb = New SPSite(GStrUrl).OpenWeb
     Dim ASitePerm As SPPermissionCollection = ASiteObj.Permissions
 
-    ' Creating a library requires the AddListItems right on the site.
-    If Not ASitePerm.DoesUserHavePermissions(SPRights.AddListItems) Then
+    ' Creating a library requires the ManageLists right on the site.
+    If Not ASitePerm.DoesUserHavePermissions(SPRights.ManageLists) Then
       ShowMsg("Permission denied to create " & IIf(LibType = "DocLib", "document", "picture") & " library", "Create Library", MessageBoxIcon.Exclamation)
       ASitePerm = Nothing
       ASiteObj.Close()
@@ -991,7 +993,8 @@ PROC_ERR:
   Private Sub DoListPerm(ByVal AStr_Type As String)
 
     On Error GoTo PROC_ERR
-    Dim ASiteObj As SPWeb = New SPSite(GStrUrl).OpenWeb
+    Dim ASite As SPSite = New SPSite(GStrUrl)
+    Dim ASiteObj As SPWeb = ASite.OpenWeb
     Dim ASitePerm As SPPermissionCollection
     ASitePerm = ASiteObj.Permissions
     ASiteObj.Close()
@@ -1003,20 +1006,20 @@ PROC_ERR:
         If Not ASitePerm.DoesUserHavePermissions(SPRights.ManageListPermissions) Then
           ShowMsg("Permission denied to manage list permission", "Manage Permissions", MessageBoxIcon.Exclamation)
           System.GC.Collect()
-          Exit Sub
+          GoTo PROC_EXIT
         End If
 
         Dim ACurList As SPList = GetListByName(DestNode.Text)
         If IsNothing(ACurList) Then
           ShowMsg("Unable to connect " & Quotes(DestNode.Text) & ". Ensure that the library exists.", "Manage Permissions", MessageBoxIcon.Information)
-          Exit Sub
+          GoTo PROC_EXIT
         End If
 
       Case "Site"
         If Not ASitePerm.DoesUserHavePermissions(SPRights.ManageRoles) Then
           ShowMsg("Permission denied to manage site permissions", "Manage Permissions", MessageBoxIcon.Exclamation)
           System.GC.Collect()
-          Exit Sub
+          GoTo PROC_EXIT
         End If
 
     End Select
@@ -1029,6 +1032,7 @@ PROC_ERR:
 
     System.GC.Collect()
 PROC_EXIT:
+    If Not ASite Is Nothing Then ASite.Dispose()
     Exit Sub
 
 PROC_ERR:
@@ -1050,9 +1054,10 @@ PROC_ERR:
     Functions.SetStatus("Retrieving library details... ")
     GetDistinctLibraryDetails()
     Functions.SetStatus(" ")
-    DoImport()
+    DoImport(ACheckinObj)
 
 PROC_EXIT:
+    If Not ACheckinObj Is Nothing Then ACheckinObj.Dispose()
     Exit Sub
 
 PROC_ERR:
@@ -1061,7 +1066,7 @@ PROC_ERR:
   End Sub
 
 
-  Private Sub DoImport()
+  Private Sub DoImport(ByVal ACheckinObj As frmCheckIn)
 
     Dim blnCancelled As Boolean
 
@@ -1097,7 +1102,7 @@ PROC_ERR:
     blnDoclibCustomPer = False
     blnSiteCustomPer = False
 
-    With New frmCheckIn
+    With ACheckinObj
       .Prepare()
       ResetStatusBar()
       blnCancelled = (.ShowDialog = DialogResult.Cancel)
@@ -1188,6 +1193,7 @@ PROC_ERR:
   Private Sub GetDistinctLibraryDetails()
     On Error GoTo PROC_ERR
     Dim ObjSPWeb As SPWeb
+    Dim ObjSPSite As SPSite
     Dim ObjFileItems As SPListItemCollection
     Dim ACurItem As DataDefinitions.Item
     Dim ACurDisLib As DistinctLibrary
@@ -1218,7 +1224,8 @@ PROC_ERR:
       frmMan.UpdateProgressBar()
     Next
 
-    ObjSPWeb = New SPSite(GStrUrl).OpenWeb()
+    ObjSPSite = New SPSite(GStrUrl)
+    ObjSPWeb = ObjSPSite.OpenWeb()
 
     For Each ACurDisLib In GobjDistinctLibraries
       ' Only existing libraries are resolved to their internal names through the server.
@@ -1231,6 +1238,8 @@ PROC_ERR:
     ObjSPWeb = Nothing
 
 PROC_EXIT:
+    If Not ObjSPWeb Is Nothing Then ObjSPWeb.Close()
+    If Not ObjSPSite Is Nothing Then ObjSPSite.Dispose()
     Functions.SetStatus(" ")
     frmMan.ResetStatusBar()
     Exit Sub
@@ -1285,6 +1294,9 @@ PROC_ERR:
       Case True
         ShowMsg("Items can not be added to a folder that is added for import.", _
                                 "Add", MessageBoxIcon.Exclamation)
+        Cursor.Current = Cursors.Default
+        ASiteObj.Close()
+        ASiteObj.Dispose()
         Exit Sub
 
       Case Else
@@ -1483,7 +1495,7 @@ PROC_ERR:
         For Each ALvItem In Me.lvwSrc.SelectedItems
           ASrcFullPath = ALvItem.Tag
           ASrcFileFolderName = ALvItem.Text
-          For i = 0 To AIntSelectedItemCount
+          For i = 0 To AIntSelectedItemCount - 1
             ACurItemFullPath = GobjItems(i).Path & "|" & GobjItems(i).Destination
             If IsSame(ACurItemFullPath, ASrcFullPath & "|" & AStrDestPath) Then
               AIsAdded = True
@@ -1726,7 +1738,7 @@ PROC_ERR:
 
 4:    If .Tag Is Nothing Then .Tag = "-1"
 
-5:    If Val(Mid(.Tag, 1, 1)) <> col Then
+5:    If .Tag = "-1" OrElse Val(Mid(.Tag, 1, 1)) <> col Then
 6:      .Tag = col & "1"
       Else
 8:      If Mid(.Tag, 2, 1) = 1 Then

@@ -28,6 +28,9 @@ Public Class MainWindowTests
         Assert.Contains("3", a.SubItems(1).Text)
         Assert.NotEqual("", a.SubItems(2).Text.Trim)
         Assert.True(IsDate(a.SubItems(3).Text))
+        ' The name column's first click sorts ascending: b.csv above the dkt... file.
+        frm.GetType.GetMethod("lvwSrc_ColumnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(frm, New Object() {frm.lvwSrc, New ColumnClickEventArgs(0)})
+        Assert.True(frm.lvwSrc.Items.IndexOf(Row(frm.lvwSrc, "b.csv")) < frm.lvwSrc.Items.IndexOf(Row(frm.lvwSrc, FileA)))
         ' Size column sorted twice: descending puts the largest file (a.txt) above b.csv.
         frm.GetType.GetMethod("lvwSrc_ColumnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(frm, New Object() {frm.lvwSrc, New ColumnClickEventArgs(1)})
         frm.GetType.GetMethod("lvwSrc_ColumnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(frm, New Object() {frm.lvwSrc, New ColumnClickEventArgs(1)})
