@@ -108,6 +108,7 @@ LocalError:
         lFrmAdvanced.ChkEndDate.Enabled = Not ABlnIsTaskTypeOnce
 
         If lFrmAdvanced.ShowDialog() = Windows.Forms.DialogResult.OK Then PrepareLabel(AFrm)
+        lFrmAdvanced.Dispose()
         lFrmAdvanced = Nothing
         Exit Sub
 
@@ -128,6 +129,7 @@ LocalError:
             PrepareLabel(AFrm)
         End If
 
+        lFrmAdvanced.Dispose()
         lFrmAdvanced = Nothing
         Exit Sub
 
@@ -195,6 +197,7 @@ LocalError:
         lFrmPassword.Init()
         ' Returns the dialog result so the caller can tell OK from cancel.
         GetPasswordForTask = lFrmPassword.ShowDialog()
+        lFrmPassword.Dispose()
         lFrmPassword = Nothing
 
     End Function
