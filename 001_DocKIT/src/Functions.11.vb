@@ -101,7 +101,7 @@ Partial Module Functions
                 Next
                 ' Drops the last three-character " | " separator and upper-cases the list, so "a |
                 ' b | " becomes "A | B".
-                LStrDays = UCase(Mid$(LStrDays, 1, Len(LStrDays) - 3))
+                If Len(LStrDays) >= 3 Then LStrDays = UCase(Mid$(LStrDays, 1, Len(LStrDays) - 3))
 
 22:             LATskNew.ScheduleType = 1
 23:             LATskNew.SetWeekInfo(AFrm.UDWeek.Value, LStrDays)
