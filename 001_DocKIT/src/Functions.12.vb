@@ -118,52 +118,57 @@ ErrHandler:
 
         LObjCn = OpenConnection(ThisApp.SchedulerDBPath, "", False)
         If SaveTaskMainDetails(AFrm, LObjCn, AStrTaskName, ABlnIsCondImport) = False Then
-            Return False
+            GoTo CloseCnFail
         End If
 
         If AFrm.name = "frmCondImportSet" Then
             If AFrm.SaveTaskConditions(LObjCn, AStrTaskName) = False Then
-                Return False
+                GoTo CloseCnFail
             End If
         End If
         ' Only creating a task writes the library, import, mapping, metadata, property and
         ' security rows. Editing rewrites just the main row and any conditions.
         If ABlnCreate = True Then
             If SaveTaskDistLibDet(LObjCn, AStrTaskName) = False Then
-                Return False
+                GoTo CloseCnFail
             End If
             If SaveTaskNewLibDet(LObjCn, AStrTaskName) = False Then
-                Return False
+                GoTo CloseCnFail
             End If
             If SaveTaskImportDetails(LObjCn, AStrTaskName, ABlnIsCondImport) = False Then
-                Return False
+                GoTo CloseCnFail
             End If
             If SaveTaskCharMap(LObjCn, AStrTaskName) = False Then
-                Return False
+                GoTo CloseCnFail
             End If
             If SaveTaskMetaData(LObjCn, AStrTaskName) = False Then
-                Return False
+                GoTo CloseCnFail
             End If
             If SaveTaskOptionalValues(LObjCn, AStrTaskName) = False Then
-                Return False
+                GoTo CloseCnFail
             End If
             If SaveTaskFileProperties(LObjCn, AStrTaskName) = False Then
-                Return False
+                GoTo CloseCnFail
             End If
             If SaveTaskSiteAreaSecurity(LObjCn, AStrTaskName) = False Then
-                Return False
+                GoTo CloseCnFail
             End If
             If SaveTaskLibSecurity(LObjCn, AStrTaskName) = False Then
-                Return False
+                GoTo CloseCnFail
             End If
         End If
         LObjCn.Close()
         LObjCn = Nothing
         Return True
+CloseCnFail:
+        On Error Resume Next
+        If Not LObjCn Is Nothing Then LObjCn.Close()
+        LObjCn = Nothing
+        Return False
 ErrHandler:
         ' This function has no numbered labels, so Erl is logged as 0 here.
         Call Log_Error(Name, CStr(System.Reflection.MethodInfo.GetCurrentMethod.Name), CStr(Erl), CStr(Err.Number), Err.Description, "")
-        Return False
+        Resume CloseCnFail
 
     End Function
 
@@ -231,6 +236,14 @@ ErrHandler:
         ' Erl reports the last numbered label reached, so renumbering or removing labels changes
         ' what is logged. Unlabelled statements report the label before them.
         Call Log_Error(Name, CStr(System.Reflection.MethodInfo.GetCurrentMethod.Name), CStr(Erl), CStr(Err.Number), Err.Description, "")
+        Resume CloseRsFail
+CloseRsFail:
+        On Error Resume Next
+        If Not LObjRs Is Nothing Then
+            LObjRs.CancelUpdate()
+            LObjRs.Close()
+        End If
+        LObjRs = Nothing
         Return False
     End Function
 
