@@ -24,6 +24,12 @@ Namespace ADODB
         adStateOpen = 1
     End Enum
 
+    Public Enum EditModeEnum
+        adEditNone = 0
+        adEditInProgress = 1
+        adEditAdd = 2
+    End Enum
+
     Public Enum DataTypeEnum
         adSmallInt = 2
         adInteger = 3

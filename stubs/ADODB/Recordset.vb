@@ -215,6 +215,19 @@ Namespace ADODB
             mIsNew = False
         End Sub
 
+        Public ReadOnly Property EditMode As Integer
+            Get
+                Return If(mEdit Is Nothing, EditModeEnum.adEditNone, If(mIsNew, EditModeEnum.adEditAdd, EditModeEnum.adEditInProgress))
+            End Get
+        End Property
+
+        ''' <summary>Drops the changed or added row without writing it.</summary>
+        Public Sub CancelUpdate()
+            CheckOpen()
+            If mIsNew Then mRows.RemoveAt(mPos) : mRowIds.RemoveAt(mPos)
+            mEdit = Nothing : mIsNew = False
+        End Sub
+
         Public Sub Delete(Optional ByVal AffectRecords As Integer = 1)
             CheckWritable()
             If EOF OrElse BOF Then Throw AdoError(3021, "Either BOF or EOF is True, or the current record has been deleted. Requested operation requires a current record.")
