@@ -47,6 +47,9 @@ Partial Module Functions
 Err:
         ' Rows already updated stay in tblSchSecurity, and the caller only gets False.
         Log_Error(Name, System.Reflection.MethodInfo.GetCurrentMethod.Name, Err.Erl, Err.Number, Err.Description, "")
+        If Not ObjNewRs Is Nothing Then ObjNewRs.Close()
+        If Not ObjRs Is Nothing Then ObjRs.Close()
+        If Not ObjCn1 Is Nothing Then ObjCn1.Close()
         Return False
     End Function
 
@@ -84,6 +87,9 @@ Err:
         Return True
 Err:
         Log_Error(Name, System.Reflection.MethodInfo.GetCurrentMethod.Name, Err.Erl, Err.Number, Err.Description, "")
+        If Not ObjNewRs Is Nothing Then ObjNewRs.Close()
+        If Not ObjRs Is Nothing Then ObjRs.Close()
+        If Not ObjCn1 Is Nothing Then ObjCn1.Close()
         Return False
     End Function
 
