@@ -178,6 +178,8 @@ Partial Module Functions
         Return objColl
 
 L0:     Log_Error(Name, System.Reflection.MethodBase.GetCurrentMethod().Name, Err.Erl, Err.Number, Err.Description, "")
+        If Not IsNothing(objGlobalAdmin) Then objGlobalAdmin.Close()
+        objGlobalAdmin = Nothing
 
     End Function
 
@@ -290,6 +292,7 @@ L0:     Log_Error(Name, System.Reflection.MethodBase.GetCurrentMethod().Name, Er
                     GC.Collect()
                 End If
             End If
+            If Not IsNothing(objSPSite) Then objSPSite.Dispose()
         Next
 
         Exit Sub
@@ -328,8 +331,9 @@ L0:     Dim ProcLine As Object
         Return strTitle
 
 L0:
-        ' Any error yields an empty title, not the original one.
-        Return ""
+        ' Any error is logged and the site's own title is kept.
+        Log_Error(Name, System.Reflection.MethodBase.GetCurrentMethod().Name, Err.Erl, Err.Number, Err.Description, "")
+        Return AstrTitle
 
     End Function
 
