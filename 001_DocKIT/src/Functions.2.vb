@@ -94,6 +94,8 @@ ErrHandler:
         Exit Sub
 ErrHandler:
         Log_Error(Name, System.Reflection.MethodBase.GetCurrentMethod.Name, Err.Erl, Err.Number, Err.Description, AStr_DBName)
+        If Not objConnClient Is Nothing AndAlso objConnClient.State <> 0 Then objConnClient.Close()
+        objConnClient = Nothing
     End Sub
 
 #End Region
@@ -157,6 +159,7 @@ ErrHandler:
             RunQuery(objConn, "Create index SecurityIDX ON tblSchMain(Sch_TaskName)")
 
 70:         vntCatObj = Nothing
+75:         objConn.Close()
 80:         objConn = Nothing
         End If
 
@@ -172,6 +175,7 @@ ErrHandler:
 
         Dim objConn As Object
         objConn = OpenConnection(ThisApp.DBPath)
+        If objConn Is Nothing Then Exit Sub
         RunQuery(objConn, "Delete * from META_DATA")
         objConn.Close()
         objConn = Nothing
