@@ -34,6 +34,9 @@ Partial Friend Module Functions
         Exit Sub
 LocalErr:
         Log_Error(Name, System.Reflection.MethodInfo.GetCurrentMethod.Name, Err.Erl, Err.Number, Err.Description, AStrMDBName)
+        On Error Resume Next
+        If Not LRst Is Nothing Then LRst.close()
+        If Not LConn Is Nothing Then LConn.close()
 
     End Sub
 
@@ -71,6 +74,7 @@ LocalErr:
 ' Normal completion also falls through to this label, so the task object is released on both
 ' paths.
 LocalErr:
+        If Err.Number <> 0 Then Log_Error(Name, System.Reflection.MethodInfo.GetCurrentMethod.Name, Err.Erl, Err.Number, Err.Description, AStrTaskName)
         objTask = Nothing
     End Sub
 
@@ -94,9 +98,8 @@ LocalErr:
         RunQuery(LConn, "Alter table tblSchRepDetails Alter Column SR_ActLogFileName Memo")
         RunQuery(LConn, "Alter table tblSchRepDetails Alter Column SR_ErrorLogFileName Memo")
         RunQuery(LConn, "Update tblSchVersion Set Sch_Version=" & Quotes(ThisApp.DBVersion))
-        RunQuery(LConn, "Alter table tblSchMain Add IsCreateRootFolder YesNo, IsIncludeSubFolders YesNo, IsIgnoreStructure YesNo")
-        ' Runs on every call and sets these three flags on all rows.
-        RunQuery(LConn, "Update tblSchMain Set IsCreateRootFolder=True, IsIncludeSubFolders = True, IsIgnoreStructure = False")
+        ' Runs only when the columns were just added and sets these three flags on all rows.
+        If RunQuery(LConn, "Alter table tblSchMain Add IsCreateRootFolder YesNo, IsIncludeSubFolders YesNo, IsIgnoreStructure YesNo") Then RunQuery(LConn, "Update tblSchMain Set IsCreateRootFolder=True, IsIncludeSubFolders = True, IsIgnoreStructure = False")
         RunQuery(LConn, "Create table tblSchSubFolders (Sch_TaskName Text(255), Sch_Path Text(255), Sch_SNo Number, Sch_SubDir Text(255))")
 
         LConn.Close()
@@ -170,6 +173,9 @@ LocalErr:
         Exit Sub
 LocalErr:
         Log_Error(Name, System.Reflection.MethodInfo.GetCurrentMethod.Name, Err.Erl, Err.Number, Err.Description, "")
+        On Error Resume Next
+        If tHideFiles Then oParent.TreeView.EndUpdate()
+        If Not IsNothing(LvSource) Then LvSource.EndUpdate()
     End Sub
 
 End Module
