@@ -129,7 +129,7 @@ Partial Module Functions
 25:
                 arrMBoxItem = arrShares
 26:
-                frmMan.initiateProgressBar(j) '---updating progressbar maximum
+                frmMan.initiateProgressBar(UBound(arrShares) + 1) '---updating progressbar maximum
             End If
 
 
