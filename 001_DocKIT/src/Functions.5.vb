@@ -252,17 +252,23 @@ Err_Handler:
 Error_Handler:
         Log_Error(Name, System.Reflection.MethodBase.GetCurrentMethod.Name, Err.Erl, _
                         Err.Number, Err.Description, "")
+        On Error GoTo -1
+        On Error Resume Next
+        If Not IsNothing(objRs) Then objRs.Close()
+        If Not IsNothing(objConn) Then objConn.Close()
 
     End Sub
     Public Sub GetPath(ByVal DestNode As TreeNode, ByRef strLibNam As String, ByRef strNodePath As String, ByVal AStrUrl As String)
         On Error GoTo Error_Handler
-        Dim objWeb As SPWeb = New SPSite(AStrUrl).OpenWeb()
+        Dim objSite As SPSite = New SPSite(AStrUrl)
+        Dim objWeb As SPWeb = objSite.OpenWeb()
 
 1:      If DestNode.Tag = "DoLib" Or DestNode.Tag = "PiLib" Then
 2:          strLibNam = DestNode.Text
 3:          strNodePath = GetLibInternalName(strLibNam, objWeb)
             objWeb.Close()
             objWeb = Nothing
+            objSite.Dispose()
             Exit Sub
         End If
 4:      strNodePath = DestNode.Text
@@ -271,6 +277,7 @@ Error_Handler:
 7:          strLibNam = DestNode.Text
             objWeb.Close()
             objWeb = Nothing
+            objSite.Dispose()
             Exit Sub
         End If
 8:      Do While (TmpNode.Tag <> "DoLib" And TmpNode.Tag <> "PiLib")
@@ -284,15 +291,19 @@ Error_Handler:
 15:         strNodePath = GetLibInternalName(strLibNam, objWeb) & "/" & strNodePath
         Else
             strLibNam = TmpNode.Text
-            strNodePath = TmpNode.Text & "/" & strNodePath
         End If
 
         objWeb.Close()
         objWeb = Nothing
+        objSite.Dispose()
         Exit Sub
 Error_Handler:
         Log_Error(Name, System.Reflection.MethodBase.GetCurrentMethod.Name, Err.Erl, _
                         Err.Number, Err.Description, "")
+        On Error GoTo -1
+        On Error Resume Next
+        If Not IsNothing(objWeb) Then objWeb.Close()
+        If Not IsNothing(objSite) Then objSite.Dispose()
     End Sub
     Public Function GetFileType(ByVal Filename As String) As String
         On Error GoTo Error_Handler
@@ -352,12 +363,14 @@ Err_Handler:
     Public Function LibExists(ByVal AStrLibDisplayName As String) As Boolean
         On Error GoTo Err_Handler
         Dim blnExists As Boolean = False
-1:      Dim objWeb As SPWeb = New SPSite(GlobalUrl).OpenWeb()
+1:      Dim objSite As SPSite = New SPSite(GlobalUrl)
+        Dim objWeb As SPWeb = objSite.OpenWeb()
 2:      Dim objList As SPList = objWeb.Lists(AStrLibDisplayName)
         blnExists = Not IsNothing(objList)
 
         objWeb.Close()
         objWeb = Nothing
+        objSite.Dispose()
         objList = Nothing
         Return (blnExists)
 
@@ -365,6 +378,9 @@ Err_Handler:
         If Err.Erl = 2 Then Resume Next 'Since if the Lib doesnt exists above line throws error
         Log_Error(Name, System.Reflection.MethodBase.GetCurrentMethod.Name, Err.Erl, _
                         Err.Number, Err.Description, "")
+        On Error GoTo -1
+        On Error Resume Next
+        If Not IsNothing(objSite) Then objSite.Dispose()
         Return (False)
     End Function
     Public Sub ReInitializeVariables()
