@@ -116,22 +116,26 @@ ErrorHandler:
                         AStr_RefCol = CStr(Obj_Fld.Title)
                         Obj_Web.Close()
                         Obj_Web = Nothing
+                        Obj_Site.Dispose()
                         Return 0 'SUCCESS
                     End If
                 Next
                 Obj_Web.Close()
                 Obj_Web = Nothing
+                Obj_Site.Dispose()
                 Return 2 'Lookup Column Not Found
             End If
         Next
         Obj_Web.Close()
         Obj_Web = Nothing
+        Obj_Site.Dispose()
         Return 1 'Lookup List Not Found
 ErrorHandler:
         If IsNothing(Obj_Web) = False Then
             Obj_Web.Close()
             Obj_Web = Nothing
         End If
+        If Obj_Site IsNot Nothing Then Obj_Site.Dispose()
         Return 3 'Error Getting
 
     End Function
@@ -155,6 +159,7 @@ ErrorHandler:
             If LCase(AStr_ColName) = LCase(CStr(Obj_Col.Title)) Then
                 Obj_Web.Close()
                 Obj_Web = Nothing
+                Obj_Site.Dispose()
 
                 Return If(Obj_Col.ReadOnlyField, CByte(1), CByte(0))
             End If
@@ -167,6 +172,7 @@ ErrorHandler:
             Obj_Web = Nothing
         End If
 
+        If Obj_Site IsNot Nothing Then Obj_Site.Dispose()
         Return 255
     End Function
 
@@ -191,7 +197,7 @@ ErrorHandler:
 
         Log_Error(Name, System.Reflection.MethodBase.GetCurrentMethod.Name, Err.Erl, Err.Number, Err.Description, "")
 
-        Resume Next
+        Return ""
 
     End Function
 
@@ -224,10 +230,12 @@ ErrorHandler:
 
         ' No metadata file configured means there is nothing to check, so the task passes.
         If Trim(AStr_FileName) = "" Then
+            AObj_Conn.Close()
             Return True
         End If
         If IO.File.Exists(AStr_FileName) = False Then
             ShowMsg("Unable to locate metadata file " & Quotes(AStr_FileName) & ". Ensure the file exists and the currently logged on user has access to the file.", ThisApp.ShortName, MessageBoxIcon.Information)
+            AObj_Conn.Close()
             Return False
         End If
 
@@ -236,6 +244,7 @@ ErrorHandler:
         AObj_invalidCol = OpenMetadataFile(AStr_FileName, AStr_ExcelWrkshtName, AStr_ExcelWrkshtName, False)
 
         If IsNothing(AObj_invalidCol) = True Then
+            AObj_Conn.Close()
             Return False
         End If
 7:
@@ -274,7 +283,10 @@ ErrorHandler:
 17:
         ' 3, 1, 1 are adOpenStatic, adLockReadOnly and adCmdText. The row whose first cell is
         ' "path", in any case, supplies the column names matched below.
+        On Error Resume Next
         AObj_Rs.Open("SELECT * FROM [" & AStr_ExcelWrkshtName & "] Where lcase([F1])='path'", AObj_invalidCol, 3, 1, 1)
+        If Err.Number <> 0 Then AObj_Rs = Nothing
+        On Error GoTo ErrorHandler
 
         If IsNothing(AObj_Rs) Then
             If AStr_ExcelName = "XLS" Then
@@ -388,6 +400,12 @@ CleanUp:
             AObj_invalidCol.close()
             AObj_invalidCol = Nothing
         End If
+        If AObj_Conn IsNot Nothing Then
+            If AObj_Conn.state <> 0 Then
+                AObj_Conn.close()
+            End If
+            AObj_Conn = Nothing
+        End If
         System.GC.Collect()
         Return AFound
 
@@ -408,6 +426,7 @@ ErrorHandler:
         Obj_Temp = Functions.OpenRecordSet("Select * from tblSiteRoleInfo Where len(SiteRole) = 0", Obj_Conn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockPessimistic, False)
 
         If IsNothing(Obj_Temp) = True Then
+            Obj_Conn.Close()
             Return False
         End If
 
