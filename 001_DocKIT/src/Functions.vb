@@ -229,6 +229,7 @@ Partial Friend Module Functions
                 .WriteLine("Language of SharePoint = " & spLanguage.DisplayName.ToString)
                 .WriteLine("Version of SharePoint service  = " & admin.Version.ToString)
                 .WriteLine("SharePoint Type = " & IIf(blnIsSPS, "SharePoint Portal Server", "Windows SharePoint Services"))
+                admin.Dispose()
                 admin = Nothing
                 .WriteLine("-".PadLeft(80, "-"))
                 .WriteLine()
@@ -307,6 +308,8 @@ Err_Handler:
         ' this point.
         webSite.Close()
         webSite = Nothing
+        colSiteInfo.Dispose()
+        colSiteInfo = Nothing
         ReDim arInsert(36)
 
         arInsert(0) = str_FullCtrl
@@ -386,6 +389,10 @@ Err_Handler:
 ' rows added before it.
 Err_Handler:
         Log_Error(Name, System.Reflection.MethodInfo.GetCurrentMethod.Name, Err.Erl, Err.Number, Err.Description)
+        If Not webSite Is Nothing Then webSite.Close()
+        If Not colSiteInfo Is Nothing Then colSiteInfo.Dispose()
+        If Not oRS Is Nothing AndAlso oRS.State <> 0 Then oRS.Close()
+        If Not cncnew Is Nothing AndAlso cncnew.State <> 0 Then cncnew.Close()
     End Sub
 #End Region
 
