@@ -64,9 +64,10 @@ Friend Class ListViewItemComparer
                 ' the first non-numeric character and gives 0 for empty text.
                 Dim textX As String = Replace(itemX.SubItems(m_Col).Text, groupSeparator, "", 1, -1, CompareMethod.Binary)
                 Dim textY As String = Replace(itemY.SubItems(m_Col).Text, groupSeparator, "", 1, -1, CompareMethod.Binary)
-                ' CInt rounds the difference, so 1.2 and 1.0 give CInt(0.2) = 0 and count as
-                ' equal.
-                result = CInt(Val(textX) - Val(textY))
+                textX = Replace(textX, System.Globalization.NumberFormatInfo.CurrentInfo.NumberDecimalSeparator, ".", 1, -1, CompareMethod.Binary)
+                textY = Replace(textY, System.Globalization.NumberFormatInfo.CurrentInfo.NumberDecimalSeparator, ".", 1, -1, CompareMethod.Binary)
+                ' CompareTo gives -1, 0 or 1, so 1.2 and 1.0 are ordered correctly.
+                result = Val(textX).CompareTo(Val(textY))
 
             Case 3
                 'date: compare as text if not a valid date
