@@ -95,7 +95,8 @@ err:    Log_Error(Name, System.Reflection.MethodInfo.GetCurrentMethod.Name, Err.
         ' The numbered labels give Err.Erl a value for Log_Error. Resume Next then goes on after
         ' the failing statement, so one bad list does not stop the loop.
         On Error GoTo ErrGetSiteList
-1:      Dim oSPweb As SPWeb = New SPSite(GStrUrl).OpenWeb
+1:      Dim oSPsite As SPSite = New SPSite(GStrUrl)
+        Dim oSPweb As SPWeb = oSPsite.OpenWeb
 2:      Dim ncLists As SPListCollection = oSPweb.Lists
         Dim oSPlist As SPList
 3:      oSPweb.Close()
@@ -108,13 +109,16 @@ err:    Log_Error(Name, System.Reflection.MethodInfo.GetCurrentMethod.Name, Err.
 
         Dim nwNodes As TreeNode
         Dim LvItem As ListViewItem
+        Dim blnIsLib As Boolean
 9:      Dim tCount As Integer = ncLists.Count
         ' With no lists, the status and progress bar are never touched.
         If tCount <= 0 Then GoTo FINISH
 10:     SetStatus("Loading " & IIf(AStrLibType = "DocLib", "document", "picture") & " libraries...")
 11:     frmMan.initiateProgressBar(ncLists.Count)
 12:     For Each oSPlist In ncLists
-            If IsDoc_PicLibrary(AStrLibType, oSPlist) Then
+            blnIsLib = False
+            blnIsLib = IsDoc_PicLibrary(AStrLibType, oSPlist)
+            If blnIsLib Then
                 If ABlnAddToTree Then
                     nwNodes = Nothing
                     nwNodes = ACurrNode.Nodes.Add(oSPlist.Title)
@@ -143,6 +147,7 @@ err:    Log_Error(Name, System.Reflection.MethodInfo.GetCurrentMethod.Name, Err.
         frmMan.ResetStatusBar()
 FINISH:
         oSPlist = Nothing : ncLists = Nothing
+        If oSPsite IsNot Nothing Then oSPsite.Dispose()
         Exit Sub
 ErrGetSiteList:
         Log_Error(Name, System.Reflection.MethodInfo.GetCurrentMethod.Name, Err.Erl, Err.Number, Err.Description, "")
@@ -160,8 +165,9 @@ ErrGetSiteList:
             SetColHead(4, AlvTarget, False, False)
         End If
 
+        Dim oSPsite As SPSite = Nothing, oSPweb As SPWeb = Nothing
         Try
-            Dim oSPweb As SPWeb = New SPSite(GStrUrl).OpenWeb
+            oSPsite = New SPSite(GStrUrl) : oSPweb = oSPsite.OpenWeb
 3:          Dim oSPfolder As SPFolder = oSPweb.GetFolder(strFolder)
             oSPweb.Close() : oSPweb = Nothing
 
@@ -205,6 +211,9 @@ ErrGetSiteList:
             ' Only SPException is caught here. Any other exception leaves the method without
             ' resetting the status bar.
             Log_Error(Name, System.Reflection.MethodInfo.GetCurrentMethod.Name, Err.Erl, Err.Number, Err.Description, "")
+        Finally
+            If oSPweb IsNot Nothing Then oSPweb.Close()
+            If oSPsite IsNot Nothing Then oSPsite.Dispose()
         End Try
 
         frmMan.ResetStatusBar()
