@@ -213,12 +213,11 @@ error_handler:
 
         For intCount = 0 To UBound(arrtemp)
             ' Cheking for blank to insert at starting
-            If OldData.IndexOf(arrtemp(intCount).ToString.Trim) = -1 Then
-                ' Presence is tested with IndexOf, so an entry contained anywhere in OldData, such
-                ' as Read inside ReadOnly, is not added again. A blank entry is never added
-                ' because IndexOf of an empty string is 0. Entries are appended untrimmed: OldData
-                ' "Read" with NewData "Read, Write" gives "Read, Write", and an empty OldData
-                ' gives a leading comma, such as ",Write".
+            If Not PermissionExists(OldData, arrtemp(intCount).ToString) Then
+                ' Presence is tested against each comma-separated entry of OldData, so Read is
+                ' still added when only ReadOnly is present. A blank entry is never added.
+                ' Entries are appended untrimmed: OldData "Read" with NewData "Read, Write" gives
+                ' "Read, Write", and an empty OldData gives a leading comma, such as ",Write".
                 OldData = OldData & "," & arrtemp(intCount)
             End If
         Next
@@ -231,6 +230,15 @@ error_handler:
         Log_Error(Name, System.Reflection.MethodBase.GetCurrentMethod.Name, CStr(Err.Erl), CStr(Err.Number), Err.Description, "")
 
         Return strNewPerData
+    End Function
+
+    Private Function PermissionExists(ByVal AStrData As String, ByVal AStrEntry As String) As Boolean
+        Dim strItem As String
+        If AStrEntry.Trim = "" Then Return True
+        For Each strItem In Split(AStrData, ",")
+            If strItem.Trim = AStrEntry.Trim Then Return True
+        Next
+        Return False
     End Function
 
     Public Sub AddPermissions()
