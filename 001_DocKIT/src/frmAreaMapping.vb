@@ -30,6 +30,7 @@ Public Class frmAreaMapping
 
 
         Conn = OpenConnection(ThisApp.DBPath, "", False)
+        Conn.BeginTrans()
 
         'If all users/groups mapped to same rights, then store in tblSiteRoleInfo (Default table)
         'Else store it in tblCusSiteMapInfo (Displays User name and their area rights)
@@ -69,6 +70,7 @@ Public Class frmAreaMapping
         End If
 
 
+        Conn.CommitTrans()
         Conn.close()
         Conn = Nothing
         System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.Default
@@ -77,9 +79,15 @@ Public Class frmAreaMapping
         Exit Sub
 ErrHndl:
         Call Log_Error(Me.Name, System.Reflection.MethodInfo.GetCurrentMethod().Name, Err.Erl, Err.Number, Err.Description, "")
-        ' Resume Next continues with the statement after the failing one, so the remaining steps
-        ' still run after a logged error, including setting the saved flag and the OK result.
-        Resume Next
+        ' After a logged error the pending changes are rolled back, and neither the saved flag
+        ' nor the OK result is set.
+        Resume SaveFailed
+SaveFailed:
+        On Error Resume Next
+        Conn.RollbackTrans()
+        Conn.close()
+        Conn = Nothing
+        System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.Default
     End Sub
 
     Private Sub cmdDefault_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdDefault.Click
@@ -168,6 +176,7 @@ ErrHndl:
             .ShowDialog()
 
         End With
+        frmChild.Dispose()
         frmChild = Nothing
         System.GC.Collect()
         System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.Default
@@ -304,6 +313,7 @@ ErrHndl:
                 .ShowDialog()
 
             End With
+            frmChild.Dispose()
             frmChild = Nothing
 
         End If

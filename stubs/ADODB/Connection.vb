@@ -82,6 +82,18 @@ Namespace ADODB
             Return Nothing
         End Function
 
+        Public Sub BeginTrans()
+            Execute("BEGIN")
+        End Sub
+
+        Public Sub CommitTrans()
+            Execute("COMMIT")
+        End Sub
+
+        Public Sub RollbackTrans()
+            Execute("ROLLBACK")
+        End Sub
+
         Public Sub Close()
             If Db Is Nothing Then Throw AdoError(3704, "Operation is not allowed when the object is closed.")
             Db.Dispose()
