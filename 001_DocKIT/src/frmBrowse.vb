@@ -76,7 +76,7 @@ errHandler:
         On Error GoTo errHandler
         Dim olocalNode As TreeNode
 
-        If IsNothing(oParent.Nodes) Then Exit Sub
+        If IsNothing(oParent.Nodes) OrElse oParent.Nodes.Count = 0 Then Exit Sub
         ' Image 12 marks the "Loading..." placeholder, so children that are not loaded yet are
         ' left unmarked.
         If oParent.Nodes(0).ImageIndex = 12 Then Exit Sub
