@@ -290,14 +290,14 @@ Partial Public Class frmCharacterMappings
             GCln_CharMap.Add(IIf(Me.ChkFolders.Checked, "Y", "N"))
 
             If chkMaxFileNameLength.Checked Then
-                GCln_CharMap.Add(txtMaxFileNameLength.Text)
+                GCln_CharMap.Add(Trim(txtMaxFileNameLength.Text))
             Else
                 ' "-1" marks a limit as off. LoadCharacterInfo tests for this.
                 GCln_CharMap.Add("-1")
             End If
 
             If chkMaxFolderNameLength.Checked Then
-                GCln_CharMap.Add(txtMaxFolderNameLength.Text)
+                GCln_CharMap.Add(Trim(txtMaxFolderNameLength.Text))
             Else
                 GCln_CharMap.Add("-1")
             End If
