@@ -134,6 +134,8 @@ Remove_Error:
                 ObjSPWeb.Close()
                 ObjSPWeb.Dispose()
                 ObjSPWeb = Nothing
+                ObjSPSite.Dispose()
+                ObjSPSite = Nothing
                 GC.Collect()
             End If
 
@@ -407,8 +409,8 @@ ErrHandler:
         Exit Sub
 ErrHandler:
         Call Log_Error(Me.Name, System.Reflection.MethodBase.GetCurrentMethod.Name, CStr(Err.Erl), CStr(Err.Number), Err.Description, "")
-        ' After logging, execution continues at the statement after the one that failed.
-        Resume Next
+        ' After logging, the form stays open.
+        Exit Sub
     End Sub
 
 #End Region
