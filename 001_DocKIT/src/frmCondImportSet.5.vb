@@ -239,6 +239,8 @@ LoadFieldDetails_Err:
                 dtModTo.Value = TimeZone.CurrentTimeZone.ToLocalTime(objRs("ModifiedDateRangeMax").Value)
             End If
         End If
+        objRs.Close()
+        objRs = Nothing
 LoadConditions_End:
         Exit Sub
 LoadConditions_Err:
