@@ -44,9 +44,11 @@ ErrHandler:
         ' Err.Erl returns the nearest numeric line label (1:, 2:, 60: ...) at or before the
         ' failing statement, so the log points to the step that failed.
         Log_Error(Me.Name, System.Reflection.MethodBase.GetCurrentMethod.Name, Err.Erl, Err.Number, Err.Description, "")
-        ' Resume Next carries on with the statement after the one that failed, so the remaining
-        ' load steps still run.
-        Resume Next
+        ' The remaining load steps are skipped and the connection is released.
+        If Not LObjCn Is Nothing Then
+            If LObjCn.State = ADODB.ObjectStateEnum.adStateOpen Then LObjCn.Close()
+            LObjCn = Nothing
+        End If
     End Sub
 
     ''To Save the Task Conditions for Edit mode of Import
@@ -108,6 +110,13 @@ ErrHandler:
         Return True
 ErrHandler:
         Log_Error(Me.Name, System.Reflection.MethodBase.GetCurrentMethod.Name, Err.Erl, Err.Number, Err.Description, "")
+        If Not LObjRs Is Nothing Then
+            If LObjRs.State = ADODB.ObjectStateEnum.adStateOpen Then
+                If LObjRs.EditMode <> ADODB.EditModeEnum.adEditNone Then LObjRs.CancelUpdate()
+                LObjRs.Close()
+            End If
+            LObjRs = Nothing
+        End If
         Return False
     End Function
 
@@ -278,7 +287,7 @@ ErrHandler:
 #End Region
 
     Private Sub cmdAddDirect_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdAddDirect.Click
-        Dim sDirectPath As String = txtSourceDirect.Text
+        Dim sDirectPath As String = txtSourceDirect.Text.Trim
         Dim sNormalizePath As String = ""
         If (sDirectPath.Trim() = String.Empty) Then
             MessageBox.Show("Source should not be empty", Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Warning)
