@@ -109,6 +109,7 @@ Public Class frmConnect
 
         Dim Node As System.Windows.Forms.TreeNode
         Dim objWeb As SPWeb
+        Dim objSite As SPSite
         Dim Obj As fennodexTreeNode
 
 1:          Node = tvTarget.SelectedNode
@@ -131,9 +132,11 @@ Public Class frmConnect
             Dim strName As String
 11:             strName = Mid(Node.Tag.ToString, 2)
 12:             GStr_SiteName = Node.Text
-13:             objWeb = (New SPSite(strName)).OpenWeb
+13:             objSite = New SPSite(strName)
+            objWeb = objSite.OpenWeb
 14:             If objWeb Is Nothing Then
 15:                 ShowMsg(c_msg, Me.Text, MessageBoxIcon.Stop)
+                objSite.Dispose()
 16:                 Cursor.Current = Cursors.Default
 17:                 Exit Sub
             End If
@@ -143,6 +146,7 @@ Public Class frmConnect
 21:                 objWeb.Close()
 22:                 objWeb.Dispose()
 23:                 objWeb = Nothing
+                objSite.Dispose()
 
 24:                 Cursor.Current = Cursors.Default
 25:                 Exit Sub
@@ -161,6 +165,7 @@ Public Class frmConnect
 36:                     objWeb.Close()
 37:                     objWeb.Dispose()
 38:                     objWeb = Nothing
+                    objSite.Dispose()
 
 39:                     Cursor.Current = Cursors.Default
 40:                     Exit Sub
@@ -175,6 +180,7 @@ Public Class frmConnect
 49:             objWeb.Close()
 50:             objWeb.Dispose()
 51:             objWeb = Nothing
+            objSite.Dispose()
 52:             DialogResult = System.Windows.Forms.DialogResult.OK
 53:             Exit Sub
         End If
@@ -283,6 +289,8 @@ LocalErr:
             BringToFront()
             SetStatus(String.Empty)
             tvTarget.SelectedNode.Nodes.Clear()
+            tvTarget.EndUpdate()
+            Cursor.Current = Cursors.Default
             Exit Sub
         End If
 
@@ -354,6 +362,7 @@ LocalErr:
             frmMan.ResetStatusBar()
             Me.Close()
         End If
+        If Not objGA Is Nothing Then objGA.Dispose()
     End Sub
 
     ''' <summary>
@@ -463,8 +472,10 @@ LocalErr:
         On Error GoTo LocalErr
         Dim objWeb As SPWeb, objSubWeb As SPWeb
         Dim objWebs As SPWebCollection
+        Dim objSite As SPSite
 
-        objWeb = (New SPSite(Mid(ANode.Tag, 2))).OpenWeb
+        objSite = New SPSite(Mid(ANode.Tag, 2))
+        objWeb = objSite.OpenWeb
 1:          objWebs = objWeb.Webs
 2:          Dim tn As fennodexTreeNode
         ' The count is read before the parent web is closed.
@@ -472,23 +483,34 @@ LocalErr:
         objWeb.Close()
         objWeb.Dispose()
         objWeb = Nothing
-        If intCount = 0 Then Exit Sub
+        If intCount = 0 Then
+            objSite.Dispose()
+            Exit Sub
+        End If
 3:          For Each objSubWeb In objWebs
             If Not IsValidWeb(objSubWeb) Then
                 ShowMsg("Unable to connect the site (" & objSubWeb.Url & ") . Please ensure the following" & vbCrLf & vbTab & "- IIS settings." & vbCrLf & vbTab & "- DNS settings." & vbCrLf & vbTab & "- Any URL redirection specified for the virtual server." & vbCrLf & vbTab & "- Template has been assigned for the site.", Me.Text, MessageBoxIcon.Stop)
+                objSubWeb.Dispose()
                 Continue For
             End If
             Dim strName As String, strTitle As String
 4:              strTitle = objSubWeb.Title
 5:              strName = Mid$(objSubWeb.Url, InStrRev(objSubWeb.Url, "/") + 1)
+            tn = Nothing
 6:              tn = New fennodexTreeNode(IIf(OptByTitle.Checked, strTitle, strName), GetImageIndex(objSubWeb), "")
+            If tn Is Nothing Then
+                objSubWeb.Dispose()
+                Continue For
+            End If
             tn.Title = strTitle
             tn.ToolTipText = "URL: " & objSubWeb.Url & vbCrLf & "Title: " & strTitle & vbCrLf & "Name: " & strName
 7:              tn.Tag = "S" & objSubWeb.Url
 
 9:              ANode.Nodes.Add(tn) ' add further elements
 11:             tn.Nodes.Add(New fennodexTreeNode("Loading...", 12, ""))
+            objSubWeb.Dispose()
         Next objSubWeb
+        objSite.Dispose()
         Exit Sub
 
 LocalErr:
@@ -501,14 +523,19 @@ LocalErr:
         On Error GoTo LocalErr
 
 1:          GlobalUrl = GetGlobalUrl(ANode)
-2:          Dim objWeb As SPWeb = (New SPSite(GlobalUrl)).OpenWeb
+2:          Dim objSite As SPSite = New SPSite(GlobalUrl)
+        Dim objWeb As SPWeb = objSite.OpenWeb
         Dim blnLib As Boolean, blnPicLib As Boolean
         Dim NewNode As fennodexTreeNode
         ' For a site or area, only document and picture libraries are listed. A list found to
         ' be a document library is not tested again as a picture library.
         If ANode.Tag.ToString.StartsWith("A") Or ANode.Tag.ToString.StartsWith("S") Then
             GlobalUrl = GlobalUrl & "/"
-            objWeb = (New SPSite(GlobalUrl)).OpenWeb
+            objWeb.Close()
+            objWeb.Dispose()
+            objSite.Dispose()
+            objSite = New SPSite(GlobalUrl)
+            objWeb = objSite.OpenWeb
             Dim Lists As SPListCollection, List As SPList
 4:              Lists = objWeb.Lists
             SetStatus("Loading libraries...")
@@ -529,6 +556,7 @@ LocalErr:
             objWeb.Close()
             objWeb.Dispose()
             objWeb = Nothing
+            objSite.Dispose()
             Lists = Nothing
             List = Nothing
             Exit Sub
@@ -557,6 +585,7 @@ LocalErr:
         objWeb.Close()
         objWeb.Dispose()
         objWeb = Nothing
+        objSite.Dispose()
         Exit Sub
 LocalErr:
         Dim ErrNo As Integer
@@ -578,13 +607,15 @@ LocalErr:
         Dim PermObj As SPPermissionCollection
         ' Both permissions are required on the parent web before the create dialog opens.
         Dim strURL As String = Mid$(tvTarget.SelectedNode.Tag, 2)
-10:         Dim objWeb As SPWeb = (New SPSite(strURL)).OpenWeb
+10:         Dim objSite As SPSite = New SPSite(strURL)
+        Dim objWeb As SPWeb = objSite.OpenWeb
 20:         PermObj = objWeb.Permissions
 30:         If Not PermObj.DoesUserHavePermissions(SPRights.CreateSSCSite) = True Or Not PermObj.DoesUserHavePermissions(SPRights.ManageSubwebs) = True Then
             ShowMsg("DocKIT requires the currently logged on user has sufficiant permission to create site.", Me.Text, MessageBoxIcon.Information)
             objWeb.Close()
             objWeb.Dispose()
             objWeb = Nothing
+            objSite.Dispose()
             Exit Sub
         End If
 
@@ -604,10 +635,16 @@ LocalErr:
         objWeb.Close()
 70:         objWeb.Dispose()
 80:         objWeb = Nothing
+        objSite.Dispose()
 
         Exit Sub
 LocalErr:
         Log_Error(Me.Name, System.Reflection.MethodInfo.GetCurrentMethod.Name, Err.Erl, Err.Number, Err.Description, "")
+        If Not objWeb Is Nothing Then
+            objWeb.Close()
+            objWeb.Dispose()
+        End If
+        If Not objSite Is Nothing Then objSite.Dispose()
     End Sub
 
     ''' <summary>
