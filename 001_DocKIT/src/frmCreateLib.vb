@@ -19,6 +19,11 @@ Public Class frmCreateLib
             Functions.ShowMsg("The library name is already in the current import list to be created as a new library. Enter a different library name.", Me.Text, MessageBoxIcon.Information)
             Exit Sub
         End If
+        If MStr_LibType = "DocLib" AndAlso Me.CmbDocumentTemplates.SelectedIndex = -1 Then
+            Functions.ShowMsg("Please select a document template.", Me.Text, MessageBoxIcon.Information)
+            Me.CmbDocumentTemplates.Focus()
+            Exit Sub
+        End If
         Cursor.Current = Cursors.WaitCursor
         ' Check name is already used.
         If Functions.LibExists(Me.TxtName.Text) Then
@@ -28,19 +33,24 @@ Public Class frmCreateLib
             Exit Sub
         End If
         'Create library
-        _SPWeb = New Microsoft.SharePoint.SPSite(Functions.GStrUrl).OpenWeb
+        Dim SPSite As Microsoft.SharePoint.SPSite
+        Dim BlnCreated As Boolean = True
+        SPSite = New Microsoft.SharePoint.SPSite(Functions.GStrUrl)
+        _SPWeb = SPSite.OpenWeb
         Select Case MStr_LibType
             Case "DocLib"
                 ' On failure, DialogResult is not set, so the dialog stays open and the user can
                 ' change the input.
-                If Not CreateDocumentLibrary() Then Exit Sub
+                BlnCreated = CreateDocumentLibrary()
             Case "PicLib"
-                If Not CreatePictureLibrary() Then Exit Sub
+                BlnCreated = CreatePictureLibrary()
         End Select
         _SPWeb.Close()
         _SPWeb.Dispose()
         _SPWeb = Nothing
+        SPSite.Dispose()
         Cursor.Current = Cursors.Default
+        If Not BlnCreated Then Exit Sub
         ' Setting DialogResult closes the modal dialog with OK.
         Me.DialogResult = DialogResult.OK
         Exit Sub
@@ -128,30 +138,36 @@ CatchException:
         Dim SPDocTemplate As Microsoft.SharePoint.SPDocTemplate
         Dim SPTemplateCollection As Microsoft.SharePoint.SPDocTemplateCollection
         Dim SPWeb As Microsoft.SharePoint.SPWeb
+        Dim SPSite As Microsoft.SharePoint.SPSite
         ' This web is opened only to read templates and is separate from _SPWeb.
-        SPWeb = New Microsoft.SharePoint.SPSite(Functions.GStrUrl).OpenWeb
-        With SPWeb
-            SPTemplateCollection = .DocTemplates
-            For Each SPDocTemplate In SPTemplateCollection
-                If SPDocTemplate.Type <> 1000 Then
-                    Me.CmbDocumentTemplates.Items.Add(SPDocTemplate.Name)
-                    ' The hidden combo is filled in step with the visible one, so the visible
-                    ' SelectedIndex also indexes the matching template object. Both lists must
-                    ' always be added to together.
-                    Me.CmbDocumentTemplateObjs.Items.Add(SPDocTemplate)
-                    If SPDocTemplate.DefaultTemplate <> "" Then
-                        ' DefaultTemplate is the template file's URL. If several templates have
-                        ' one, the last one listed wins. If none do, nothing is selected until the
-                        ' user picks one.
-                        Me.CmbDocumentTemplates.SelectedIndex = Me.CmbDocumentTemplates.Items.Count - 1
+        SPSite = New Microsoft.SharePoint.SPSite(Functions.GStrUrl)
+        SPWeb = SPSite.OpenWeb
+        Try
+            With SPWeb
+                SPTemplateCollection = .DocTemplates
+                For Each SPDocTemplate In SPTemplateCollection
+                    If SPDocTemplate.Type <> 1000 Then
+                        Me.CmbDocumentTemplates.Items.Add(SPDocTemplate.Name)
+                        ' The hidden combo is filled in step with the visible one, so the visible
+                        ' SelectedIndex also indexes the matching template object. Both lists must
+                        ' always be added to together.
+                        Me.CmbDocumentTemplateObjs.Items.Add(SPDocTemplate)
+                        If SPDocTemplate.DefaultTemplate <> "" Then
+                            ' DefaultTemplate is the template file's URL. If several templates have
+                            ' one, the last one listed wins. If none do, nothing is selected until the
+                            ' user picks one.
+                            Me.CmbDocumentTemplates.SelectedIndex = Me.CmbDocumentTemplates.Items.Count - 1
+                        End If
                     End If
-                End If
-            Next
-        End With
-        SPTemplateCollection = Nothing
-        SPWeb.Close()
-        SPWeb.Dispose()
-        SPWeb = Nothing
+                Next
+            End With
+        Finally
+            SPTemplateCollection = Nothing
+            SPWeb.Close()
+            SPWeb.Dispose()
+            SPWeb = Nothing
+            SPSite.Dispose()
+        End Try
         System.GC.Collect()
     End Sub
 
