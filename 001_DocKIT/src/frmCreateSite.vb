@@ -59,11 +59,14 @@ Public Class frmCreateSite
 
         For Each SCWeb As Microsoft.SharePoint.SPWeb In SCSite.AllWebs
             ' Both sides are lower-cased so the address check ignores case.
-            If IsSame(LCase(SCWeb.Url), LCase(Me.LblSiteAddress.Text & Me.txtSitename.Text)) Then
+            If IsSame(LCase(SCWeb.Url), LCase(Me.MStr_Url & "/" & Me.txtSitename.Text)) Then
                 ShowMsg("The Web site address " & Quotes(Me.LblSiteAddress.Text & Me.txtSitename.Text) & " is already in use.", Me.Text, MessageBoxIcon.Information)
                 Me.txtSitename.Focus()
+                SCWeb.Dispose()
+                SCSite.Dispose()
                 Exit Sub
             End If
+            SCWeb.Dispose()
         Next
 
 2:      Dim SCSPWeb As Microsoft.SharePoint.SPWeb = SCSite.OpenWeb()
@@ -94,6 +97,7 @@ Public Class frmCreateSite
         SCSPWeb.Close()
         SCSPWeb.Dispose()
         SCSPWeb = Nothing
+        SCSite.Dispose()
 
         Cursor.Current = Cursors.Default
         Me.DialogResult = DialogResult.OK
@@ -108,6 +112,9 @@ L0:     If Err.Erl <= 2 Then
             ShowMsg("An error occured while creating the site." & vbCrLf & vbCrLf & Err.Description, Me.Text, MessageBoxIcon.Warning)
         End If
         Log_Error(Me.Name, System.Reflection.MethodInfo.GetCurrentMethod.Name, Err.Erl, Err.Number, Err.Description, Me.MStr_Url & ", " & Me.MI_ImageIndex.ToString)
+        If Not (SCSPWeb Is Nothing) Then SCSPWeb.Dispose()
+        If Not (oMX Is Nothing) Then oMX.Dispose()
+        If Not (SCSite Is Nothing) Then SCSite.Dispose()
         Cursor.Current = Cursors.Default
     End Sub
 
