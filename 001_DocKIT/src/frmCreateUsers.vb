@@ -140,8 +140,10 @@ Public Class frmCreateUsers
         Dim mySpRole As SPRole
         Dim myLstItem As ListViewItem
         Dim myWEB As SPWeb
+        Dim mySite As SPSite
 
-        myWEB = New SPSite(GStrUrl).OpenWeb()
+        mySite = New SPSite(GStrUrl)
+        myWEB = mySite.OpenWeb()
 
         mySiteGroup = myWEB.Roles
         myWEB.Close()
@@ -160,6 +162,7 @@ Public Class frmCreateUsers
 
         mySiteGroup = Nothing
         mySpRole = Nothing
+        mySite.Dispose()
 
         Exit Sub
 ErrHandler:
@@ -177,6 +180,7 @@ ErrHandler:
         Dim LDbl_Tmp As Double
         Dim LEnm_Role As Microsoft.SharePoint.Portal.Security.PortalRight
         Dim myWeb As SPWeb
+        Dim mySite As SPSite
 
         On Error GoTo ErrHandler
 
@@ -200,7 +204,8 @@ ErrHandler:
             LDbl_Tmp += LP_Item.Tag
         Next
 
-        myWeb = New SPSite(GStrUrl).OpenWeb()
+        mySite = New SPSite(GStrUrl)
+        myWeb = mySite.OpenWeb()
 
         myCntxt = GetCntxt(GStrUrl)
         myArea = Microsoft.SharePoint.Portal.SiteData.AreaManager.GetArea(myCntxt, myWeb.ID)
@@ -215,7 +220,9 @@ ErrHandler:
         System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.Default
 
         myWeb.Close()
+        myWeb.Dispose()
         myWeb = Nothing
+        mySite.Dispose()
 
         Call ShowMsg("User added successfully", Me.Text, MsgBoxStyle.Information)
 
@@ -227,6 +234,8 @@ ErrHandler:
         Call ShowMsg("The following error occured while adding " & Quotes(Me.txtUsername.Text) & vbCrLf & vbCrLf & Err.Description, Me.Text, MsgBoxStyle.Exclamation)
         Log_Error(Me.Name, System.Reflection.MethodBase.GetCurrentMethod.Name, Err.Erl, Err.Number, Err.Description, GStrUrl & ", " & Me.txtUsername.Text)
         System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.Default
+        If Not myWeb Is Nothing Then myWeb.Dispose()
+        If Not mySite Is Nothing Then mySite.Dispose()
     End Sub
 
     'Purpose      : Adding user to doclib
@@ -239,6 +248,7 @@ ErrHandler:
         Dim myRole As SPMember
         Dim mySpUser As SPUser
         Dim myTmp As SPMember
+        Dim mySite As SPSite
 
         On Error GoTo ErrHandler
 
@@ -256,7 +266,8 @@ ErrHandler:
 
         System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.WaitCursor
 
-        myWeb = New SPSite(GStrUrl).OpenWeb()
+        mySite = New SPSite(GStrUrl)
+        myWeb = mySite.OpenWeb()
 
         ' The list is found by the tree node's text, which must match the list title.
         myList = myWeb.Lists(frmMan.DestNode.Text)
@@ -304,6 +315,7 @@ ErrHandler:
         End If
         myWeb.Dispose()
         myWeb = Nothing
+        mySite.Dispose()
         System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.Default
 
         Call ShowMsg("User added successfully", Me.Text, MsgBoxStyle.Information)
@@ -313,6 +325,8 @@ ErrHandler:
 ErrHandler:
         Call ShowMsg("The following error occured while adding " & Quotes(Me.txtUsername.Text) & vbCrLf & vbCrLf & Err.Description, Me.Text, MsgBoxStyle.Exclamation)
         Log_Error(Me.Name, System.Reflection.MethodBase.GetCurrentMethod.Name, Err.Erl, Err.Number, Err.Description, GStrUrl & "," & frmMan.DestNode.Text & ", " & Me.txtUsername.Text)
+        If Not myWeb Is Nothing Then myWeb.Dispose()
+        If Not mySite Is Nothing Then mySite.Dispose()
     End Sub
 
     'Purpose      : Adding use to a site
@@ -322,6 +336,7 @@ ErrHandler:
         Dim myRole As SPRole
         Dim myGroup As SPGroup
         Dim LStr_Msg As String
+        Dim mySite As SPSite
 
         On Error GoTo ErrHandler
 
@@ -339,7 +354,8 @@ ErrHandler:
         System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.WaitCursor
 
         With Me.Lview.CheckedItems
-            myWeb = New SPSite(GStrUrl).OpenWeb()
+            mySite = New SPSite(GStrUrl)
+            myWeb = mySite.OpenWeb()
 
             ' A name with a backslash is a domain login. It is added to every checked site group,
             ' with the part after the backslash as display name, e.g. "DOMAIN\name" gives "name".
@@ -356,6 +372,10 @@ ErrHandler:
                 LStr_Msg = CreateCsGroup(myWeb)
                 If LStr_Msg <> "" Then
                     Call ShowMsg("The following error occured while adding " & Quotes(Me.txtUsername.Text) & vbCrLf & LStr_Msg, Me.Text, MsgBoxStyle.Exclamation)
+                    myWeb.Close()
+                    myWeb.Dispose()
+                    mySite.Dispose()
+                    System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.Default
                     Exit Sub
                 Else
                     myGroup = myWeb.SiteGroups(Me.txtUsername.Text)
@@ -370,6 +390,7 @@ ErrHandler:
             myWeb.Close()
             myWeb.Dispose()
             myWeb = Nothing
+            mySite.Dispose()
         End With
 
         System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.Default
