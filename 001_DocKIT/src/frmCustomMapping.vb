@@ -287,6 +287,7 @@ L0:
                 End If
             Next
             frmTmp.ShowDialog()
+            frmTmp.Dispose()
             frmTmp = Nothing
         End With
         Exit Sub
