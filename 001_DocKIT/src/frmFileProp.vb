@@ -151,6 +151,7 @@ Public Class frmFileProp
         End With
 
         OForm.ShowDialog()
+        OForm.Dispose()
     End Sub
 
 
@@ -434,7 +435,10 @@ Public Class frmFileProp
                 .flxCols.AutoSize(0, .flxCols.Cols - 1)
                 .ShowDialog()
             End With
+            ObjErrFrm.Dispose()
             ObjErrFrm = Nothing
+        Else
+            ObjErrFrm.Dispose()
         End If
         Return BLnError
     End Function
