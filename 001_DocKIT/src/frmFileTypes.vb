@@ -64,6 +64,7 @@ L0:
             Exit Sub
         End If
 
+        Try
         rs = OpenRecordSet("Select * from tblFileTypes", cn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockPessimistic, False)
 
         If Not IsNothing(rs) Then
@@ -96,8 +97,16 @@ L0:
 
         End If
 
-
-        cn.Close()
+        Catch ex As Exception
+            Log_Error(Me.Name, System.Reflection.MethodBase.GetCurrentMethod().Name, Err.Erl, Err.Number, Err.Description, "")
+        Finally
+            If Not IsNothing(rs) Then
+                If rs.EditMode <> 0 Then rs.CancelUpdate()
+                rs.Close()
+                rs = Nothing
+            End If
+            cn.Close()
+        End Try
         cn = Nothing
         GC.Collect()
 
@@ -196,6 +205,7 @@ L0:
 L0:
 
         Log_Error(Me.Name, System.Reflection.MethodBase.GetCurrentMethod().Name, Err.Erl, Err.Number, Err.Description, "")
+        lvwFiles.Items.Clear()
 
         Cursor.Current = Windows.Forms.Cursors.Default
         Exit Function
