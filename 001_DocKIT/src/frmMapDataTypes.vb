@@ -305,6 +305,10 @@ ErrHandler:
         LObj_frmColError.ShowDialog()
     End Sub
 
+    Private Sub frmMapDataTypes_Disposed(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Disposed
+        If LObj_frmColError IsNot Nothing Then LObj_frmColError.Dispose()
+    End Sub
+
 #Region "Data type combo handler"
     Private Sub cboDataTypes_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles cboDataTypes.KeyDown
         ' F4, Up and Down pass through for opening and moving in the list. All other keys except
@@ -492,7 +496,8 @@ ErrHandler:
         On Error GoTo ErrHandler
 
         If flxDataTypes.TextMatrix(flxDataTypes.Row, 1) = "" Then Exit Sub
-        Dim LObj_OptionalValues As OptionalValues = colColumn(flxDataTypes.TextMatrix(flxDataTypes.Row, 0))
+        Dim LObj_OptionalValues As OptionalValues = Nothing
+        If flxDataTypes.TextMatrix(flxDataTypes.Row, 4) = "Yes" Then LObj_OptionalValues = colColumn(flxDataTypes.TextMatrix(flxDataTypes.Row, 0))
 
         Dim LstrMandat As String
 
@@ -1018,6 +1023,7 @@ ErrHandler:
         ' Set first so the one-time work in frmMapDataTypes_Activated runs when the dialog is
         ' shown.
         LB_Loaded = True
+        If LObj_frmColError IsNot Nothing Then LObj_frmColError.Dispose()
         LObj_frmColError = New frmColError
         CmbDateFormat.SelectedIndex = 0
         CmbTimeFormat.SelectedIndex = 0
