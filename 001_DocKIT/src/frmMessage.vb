@@ -47,7 +47,7 @@ Public Class frmMessage
             CmdYes.Left = CmdNo.Left
             CmdNo.Left = CmdNoAll.Left
         End If
-        CmdNo.Focus()
+        Me.ActiveControl = CmdNo
         Dim Result As Windows.Forms.DialogResult = ShowDialog()
         Select Case Result
             ' Yes and Yes to All both mean overwrite (1). Any other result leaves 0.
