@@ -51,6 +51,7 @@ Public Class frmMetaData
             .ShowDialog()
         End With
 
+        LFrmMetaDataSample.Dispose()
         LFrmMetaDataSample = Nothing
         Me.Refresh()
     End Sub
@@ -180,9 +181,9 @@ ErrorHandler:
         Dim LIntIndex As Integer
         Dim LStrColumnInfo As String = ""
 
-        ' Any failing step is skipped and the next line runs. Failures show up only through the
-        ' return values checked below.
-        On Error Resume Next
+        ' Any failing step jumps to ErrorHandler, which logs the error. Other failures show up
+        ' through the return values checked below.
+        On Error GoTo ErrorHandler
 
         ' Globals and Tags are cleared first, so a cancelled or failed run never leaves a record
         ' of an earlier extraction.
