@@ -52,7 +52,7 @@ L0:
     ''' </summary>
     Private Sub frmMetadataFilter_Closing(ByVal sender As Object, ByVal e As CancelEventArgs) Handles Me.Closing
         'close the meta data connection on closing the window
-        LObjCn.Close()
+        If LObjCn IsNot Nothing Then LObjCn.Close()
         LObjCn = Nothing
     End Sub
 
@@ -259,6 +259,7 @@ L0:
         With New frmVerifyMeta
             .Process(StrCondition, False, StrCaption)
             .ShowDialog()
+            .Dispose()
         End With
 
         Exit Sub
@@ -349,6 +350,8 @@ L0:
         Exit Sub
 L0:
         Log_Error(Me.Name, System.Reflection.MethodInfo.GetCurrentMethod.Name, Erl(), Err.Number, Err.Description, "")
+        If LRs IsNot Nothing Then LRs.Close()
+        LRs = Nothing
     End Sub
 
     Private Sub cmbOperator_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmbOperator.SelectedIndexChanged
@@ -392,7 +395,7 @@ L0:
             Select Case strDataType
                 Case "Date and Time"
                     LstrValue = Quotes(cmbValue.Text)
-                    LstrValueBack = "#" & Format(CDate(cmbValue.Text), "MM/dd/yyyy HH:mm") & "#"
+                    LstrValueBack = "#" & CDate(cmbValue.Text).ToString("MM/dd/yyyy HH:mm", Globalization.CultureInfo.InvariantCulture) & "#"
                 Case "Single line of text"
                     LstrValue = Quotes(cmbValue.Text)
                     LstrValueBack = LstrValue
