@@ -115,7 +115,8 @@ ExitProc:
 Err_Hand:
         ' This method has no numbered lines, so Err.Erl is 0 here.
         Log_Error(Name, System.Reflection.MethodBase.GetCurrentMethod.Name, Err.Erl, Err.Number, Err.Description, "")
-        Return False
+        LoadDetails = False
+        Resume ExitProc
     End Function
 
     ''' <summary>
@@ -128,7 +129,7 @@ Err_Hand:
         ' finding the list by name) as connection failures, so those labels must stay on those
         ' statements.
         On Error GoTo Error_Handler
-1:      Dim thisSite As SPWeb = New SPSite(GStrUrl).OpenWeb()
+1:      Dim thisSPSite As New SPSite(GStrUrl) : Dim thisSite As SPWeb = thisSPSite.OpenWeb()
 2:      Dim thislist As SPList = thisSite.Lists(frmMan.DestNode.Text)
 3:      Dim ACollPermi As SPPermissionCollection = thislist.Permissions
 
@@ -218,6 +219,7 @@ Err_Hand:
         End If
 60:     thisSite.Close()
 61:     thisSite = Nothing
+        thisSPSite.Dispose()
         Return True
 Error_Handler:
         Dim loc_Erl = Err.Erl
@@ -228,6 +230,8 @@ Error_Handler:
         If (loc_Erl = 1 Or loc_Erl = 2) Then
             ShowMsg("The following error occured while connecting " & Quotes(frmMan.DestNode.Text) & vbNewLine & vbNewLine & loc_Errdesc, ThisApp.ShortName, MessageBoxIcon.Information)
             Log_Error(Name, System.Reflection.MethodBase.GetCurrentMethod.Name, loc_Erl, Loc_Errnumber, loc_Errdesc, "")
+            If Not thisSite Is Nothing Then thisSite.Close()
+            If Not thisSPSite Is Nothing Then thisSPSite.Dispose()
             Return False
         Else
             ' WinForms raises an error containing "in more than one place" when an item already in
@@ -246,7 +250,7 @@ Error_Handler:
 
         On Error GoTo Err_Hand
 
-1:      Dim ThisSite As SPWeb = New SPSite(GStrUrl).OpenWeb()
+1:      Dim ThisSPSite As New SPSite(GStrUrl) : Dim ThisSite As SPWeb = ThisSPSite.OpenWeb()
 2:      Dim loc_Str As String
         Dim ACollUsers As SPUserCollection = ThisSite.Users
         Dim AObj_User As SPUser, AObj_Groups As SPGroup, AObj_Roles As SPRoleCollection
@@ -333,6 +337,7 @@ Error_Handler:
         AObj_Roles = ThisSite.Roles
 
         If AObj_Roles.Count = 0 Then
+            Lvlitem = New ListViewItem
             Lvlitem.Text = "     -"
         End If
         ' Str starts as Nothing. The & operator treats it as empty and Len(Nothing) is 0, so a
@@ -411,6 +416,7 @@ Error_Handler:
         End If
         ThisSite.Close()
         ThisSite = Nothing
+        ThisSPSite.Dispose()
         Return True
 Err_Hand:
         Dim loc_Erl = Err.Erl
@@ -422,6 +428,8 @@ Err_Hand:
         If loc_Erl = 1 Then
             ShowMsg("The following error occured while connecting " & frmMan.DestNode.Text & vbNewLine & vbNewLine & loc_Errdesc, ThisApp.ShortName, MessageBoxIcon.Information)
             Log_Error(Name, System.Reflection.MethodBase.GetCurrentMethod.Name, Err.Erl, Err.Number, Err.Description, frmMan.DestNode.Text)
+            If Not ThisSite Is Nothing Then ThisSite.Close()
+            If Not ThisSPSite Is Nothing Then ThisSPSite.Dispose()
             Return False
         Else
             ' Duplicate-item errors are resumed without being logged.
@@ -443,7 +451,7 @@ Err_Hand:
     Private Function LoadAreaDetails() As Boolean
         On Error GoTo Err_Hand
 1:      Dim AObj_Roles As Microsoft.SharePoint.Portal.Security.Role()
-2:      Dim ThisSite As SPWeb = New SPSite(GStrUrl).OpenWeb()
+2:      Dim ThisSPSite As New SPSite(GStrUrl) : Dim ThisSite As SPWeb = ThisSPSite.OpenWeb()
 3:      Dim AContext As PortalContext
 4:      AContext = modSPS.GetCntxt(GStrUrl)
 5:      Dim objArea As SiteData.Area = AreaManager.GetArea(AContext, ThisSite.ID)
@@ -475,6 +483,7 @@ Err_Hand:
         End If
         ThisSite.Close()
         ThisSite = Nothing
+        ThisSPSite.Dispose()
         Return True
 
 Err_Hand:
@@ -483,6 +492,8 @@ Err_Hand:
         Dim loc_Errdesc = Err.Description
         ShowMsg("The following error occured while connecting " & frmMan.DestNode.Text & vbNewLine & vbNewLine & loc_Errdesc, ThisApp.ShortName, MessageBoxIcon.Information)
         Log_Error(Name, System.Reflection.MethodBase.GetCurrentMethod.Name, Err.Erl, Err.Number, Err.Description, "")
+        If Not ThisSite Is Nothing Then ThisSite.Close()
+        If Not ThisSPSite Is Nothing Then ThisSPSite.Dispose()
         Return False
     End Function
 
