@@ -213,6 +213,8 @@ ErrHandler:
             Ch_mlp.CheckState = CheckState.Unchecked
             Ch_mpv.CheckState = CheckState.Unchecked
             Ch_ai.CheckState = CheckState.Unchecked
+            Ch_ei.CheckState = CheckState.Unchecked
+            Ch_di.CheckState = CheckState.Unchecked
             Ch_Acp.CheckState = CheckState.Unchecked
             Ch_adpwp.CheckState = CheckState.Unchecked
             Ch_upwp.CheckState = CheckState.Unchecked
