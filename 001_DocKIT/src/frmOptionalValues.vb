@@ -88,9 +88,9 @@ Public Class frmOptionalValues
                 Col.CalculatedValue = Not optChoiceTxt.Checked
 
             Case "Number"
-                ' Val of an empty box is 0, so a minimum of "5" with an empty maximum is rejected
-                ' as 5 > 0.
-                If Val(txtMin.Text) > Val(txtMax.Text) Then
+                ' An empty maximum means no upper limit, so the order is checked only when a
+                ' maximum is given.
+                If txtMax.Text <> "" And Val(txtMin.Text) > Val(txtMax.Text) Then
                     ShowMsg("Please enter a valid Maximum and Minimum value. The Minimum must be less than or equal to the Maximum.", Me.Text, MsgBoxStyle.Information)
                     txtMin.Focus()
                     Exit Sub
@@ -119,7 +119,7 @@ Public Class frmOptionalValues
                 Col.DisplayFormat = cmbNumdecPlaces.SelectedIndex
 
             Case "Currency"
-                If Val(txtMi.Text) > Val(txtMa.Text) Then
+                If txtMa.Text <> "" And Val(txtMi.Text) > Val(txtMa.Text) Then
                     ShowMsg("Please enter a valid Maximum and Minimum value. The Minimum must be less than or equal to the Maximum.", Me.Text, MsgBoxStyle.Information)
                     txtMi.Focus()
                     Exit Sub
@@ -260,9 +260,11 @@ err_Renamed:
         Dim _SpList As SPList
         Dim Tmpcol As SPListCollection
         Dim objWss As SPWeb
+        Dim objSite As SPSite
 
         On Error GoTo Err_Handler
-        objWss = New SPSite(GStrUrl).OpenWeb
+        objSite = New SPSite(GStrUrl)
+        objWss = objSite.OpenWeb
         Tmpcol = objWss.Lists
         objWss.Close()
         objWss = Nothing
@@ -272,9 +274,11 @@ err_Renamed:
                 cmbLists.Items.Add(_SpList.ToString.Trim)
             End If
         Next
+        objSite.Dispose()
         Exit Sub
 Err_Handler:
         Log_Error(Me.Name, System.Reflection.MethodBase.GetCurrentMethod.Name, Err.Erl, Err.Number, Err.Description, "")
+        If Not objSite Is Nothing Then objSite.Dispose()
     End Sub
 #End Region
 
@@ -283,6 +287,7 @@ Err_Handler:
         Dim objSpField As SPField
         Dim objWss As SPWeb
         Dim objSpList As SPList
+        Dim objSite As SPSite
 
         On Error GoTo Err_Handler
         ' The user information lookup offers a fixed set of columns and needs no server call.
@@ -301,7 +306,8 @@ Err_Handler:
             Exit Sub
         End If
 
-        objWss = New SPSite(GStrUrl).OpenWeb
+        objSite = New SPSite(GStrUrl)
+        objWss = objSite.OpenWeb
         objSpList = objWss.Lists(cmbLists.Text.Trim)
         objWss.Close()
         objWss = Nothing
@@ -310,6 +316,7 @@ Err_Handler:
         If Not CanRetrieveColumns(objSpList) Then
             cmdOk.Enabled = False
             objSpList = Nothing
+            objSite.Dispose()
             Exit Sub
         End If
         For Each objSpField In objSpList.Fields
@@ -326,9 +333,11 @@ Err_Handler:
         ' is not enabled here.
         cmbColoumn.SelectedIndex = 0
         cmdOk.Enabled = True
+        objSite.Dispose()
         Exit Sub
 Err_Handler:
         Log_Error(Me.Name, System.Reflection.MethodBase.GetCurrentMethod.Name, Err.Erl, Err.Number, Err.Description, "")
+        If Not objSite Is Nothing Then objSite.Dispose()
 
     End Sub
 #End Region
