@@ -43,7 +43,9 @@ Friend Class frmSchSetting
             End If
         End If
 
+        Dim LStrPassword As String = GStrPassword
         TxtRunas.Text = Trim(TxtRunas.Text)
+        GStrPassword = LStrPassword
         If TxtRunas.Text = "" Then
             ShowMsg("User Name(Run As) should not be empty.", Me.Text, System.Windows.Forms.MessageBoxIcon.Information)
             Exit Sub
@@ -78,7 +80,7 @@ Friend Class frmSchSetting
         Exit Sub
 ErrHandler:
         Log_Error(Me.Name, System.Reflection.MethodInfo.GetCurrentMethod.Name, Err.Erl, Err.Number, Err.Description, "")
-        Resume Next
+        ShowMsg("Unable to save the schedule.", Me.Text, System.Windows.Forms.MessageBoxIcon.Exclamation)
     End Sub
 
     Private Sub cmdSetpassword_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles CmdSetpassword.Click
