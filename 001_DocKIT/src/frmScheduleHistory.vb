@@ -166,6 +166,7 @@ Public Class frmScheduleHistory
         flxJobDetails.Col = 0
         Exit Sub
 LOAD_PROFILE_HISTORY_GRID:
+        LErr = True
         Log_Error(Me.Name, System.Reflection.MethodBase.GetCurrentMethod.Name, Err.Erl, Err.Number, Err.Description, "")
         Resume Next
     End Sub
@@ -207,6 +208,9 @@ LoadFields_Err:
     End Sub
 
     Private Sub ShowFile(ByVal AstrFileName As String)
+        ' Any error in this routine is skipped, so the cursor is still reset after a failed
+        ' open.
+        On Error Resume Next
         ' This text marks a row with no file to open.
         If AstrFileName = _NO_METADATAERROR Then Exit Sub
         If File.Exists(AstrFileName) = False Then
