@@ -84,6 +84,10 @@ L0:
 L0:
         Dim lstrerr As String = Err.Erl
         Log_Error(Me.Name, System.Reflection.MethodInfo.GetCurrentMethod.Name, lstrerr, Err.Number, Err.Description, "")
+        If lRs IsNot Nothing AndAlso lRs.State <> 0 Then lRs.Close()
+        lRs = Nothing
+        If lCn IsNot Nothing AndAlso lCn.State <> 0 Then lCn.Close()
+        lCn = Nothing
     End Sub
 
 #End Region
