@@ -43,6 +43,7 @@ Module modSPS
         Exit Function
 ErrorHandler:
         Call Log_Error(Name, System.Reflection.MethodInfo.GetCurrentMethod.Name, CStr(Err.Erl), CStr(Err.Number), Err.Description, AGuid.ToString)
+        If Not IsNothing(objWeb) Then objWeb.Close()
         GetArea = Nothing
     End Function
     Public Function FindPortalSite(ByVal AGuid As Guid) As Microsoft.SharePoint.Portal.Topology.PortalSite
@@ -114,6 +115,7 @@ ErrorHandler:
         Dim objPortalSite As PortalSite
         Dim objGuid As Guid
         Dim blnIsPortalSite As Boolean
+        Dim objVirtualServerRet As SPVirtualServer = Nothing
 
         objVirtualServerCollection = GetVirtualServers()
 
@@ -135,11 +137,17 @@ ErrorHandler:
                     If blnIsPortalSite Then
                         objGuid = objVirtualServer.VirtualServerId
 
-                        If objGuid.Equals(objPortalSite.VirtualServer.ID) Then Exit For
+                        If objGuid.Equals(objPortalSite.VirtualServer.ID) Then
+                            objVirtualServerRet = objVirtualServer
+                            Exit For
+                        End If
                     Else
                         objGuid = objVirtualServer.VirtualServerId
 
-                        If objGuid.Equals(AGUID) Then Exit For
+                        If objGuid.Equals(AGUID) Then
+                            objVirtualServerRet = objVirtualServer
+                            Exit For
+                        End If
                     End If
             End Select
         Next
@@ -147,7 +155,7 @@ ErrorHandler:
         objVirtualServerCollection = Nothing
         objPortalSite = Nothing
 
-        GetVirtualServerSPS = objVirtualServer
+        GetVirtualServerSPS = objVirtualServerRet
         Exit Function
 ErrorHandler:
         Call Log_Error(Name, System.Reflection.MethodInfo.GetCurrentMethod.Name, CStr(Err.Erl), CStr(Err.Number), Err.Description, "")
@@ -206,6 +214,7 @@ ErrorHandler:
         Dim objPortalContext As PortalContext
         Dim objRootWeb As SPWeb
         Dim objOpenWeb As SPWeb
+        Dim objSite As SPSite = Nothing
         Dim objSubArea As Microsoft.SharePoint.Portal.SiteData.Area
         Dim objArea As Microsoft.SharePoint.Portal.SiteData.Area
         Dim objParentNode As fennodexTreeNode
@@ -235,7 +244,8 @@ ErrorHandler:
 
         objPortalContext = PortalApplication.GetContext(objGuid)
 
-        objOpenWeb = New SPSite(Mid(ANode.Tag, 2)).OpenWeb
+        objSite = New SPSite(Mid(ANode.Tag, 2))
+        objOpenWeb = objSite.OpenWeb
 
         objGuid = objOpenWeb.ID
 
@@ -277,6 +287,8 @@ ErrorHandler:
 
         objOpenWeb.Close()
         objOpenWeb = Nothing
+        objSite.Close()
+        objSite = Nothing
 
         If Not IsNothing(objRootWeb) Then
             objRootWeb.Close()
@@ -297,6 +309,9 @@ ErrorHandler:
         ' sub-areas are still added.
         If IsNothing(objArea) Then
             Call ShowMsg("Unable to enumerate sub-areas due to the following error:" & ControlChars.NewLine & strErr, ThisApp.ShortName, MessageBoxIcon.Information)
+            If Not IsNothing(objOpenWeb) Then objOpenWeb.Close()
+            If Not IsNothing(objSite) Then objSite.Close()
+            If Not IsNothing(objRootWeb) Then objRootWeb.Close()
             Exit Sub
         Else
             Resume Next
