@@ -113,12 +113,12 @@ ErrHandler:
     End Sub
 
     ''' <summary>
-    ''' Path comes from the current working directory, not the executable's folder. A different
-    ''' start folder changes where files, databases and logs are looked for.
+    ''' Path comes from the executable's folder, not the current working directory. A different
+    ''' start folder does not change where files, databases and logs are looked for.
     ''' </summary>
     Private Function InitAPPInfo()
         Dim FileVersion As System.Diagnostics.FileVersionInfo = System.Diagnostics.FileVersionInfo.GetVersionInfo(Application.ExecutablePath)
-        ThisApp.Path = System.Environment.CurrentDirectory
+        ThisApp.Path = Application.StartupPath
         If Not ThisApp.Path.EndsWith("\") Then
             ThisApp.Path = ThisApp.Path & "\"
         End If
