@@ -57,9 +57,9 @@ Friend Class FPRPCDocument
     Friend Sub New(ByVal FileURL As String)
         MyBase.New()
         m_FileURL = FileURL
-        ' Every new instance resets the shared Credential to the default credentials, which
-        ' affects all instances.
-        Credential = System.Net.CredentialCache.DefaultCredentials
+        ' A new instance sets the shared Credential to the default credentials only when none
+        ' has been assigned; the shared value affects all instances.
+        If Credential Is Nothing Then Credential = System.Net.CredentialCache.DefaultCredentials
     End Sub
 
 #End Region
@@ -210,6 +210,10 @@ Friend Class FPRPCDocument
             ' Transport and server exceptions are returned as text rather than thrown, so Upload
             ' reports them the same way as server messages.
             Return " <P Class='Error'>The following error occurred while uploading the file: <Br/>" & ex.Message & "</P>"
+        Finally
+            If RequestStream IsNot Nothing Then RequestStream.Close()
+            If objStreamReader IsNot Nothing Then objStreamReader.Close()
+            If Response IsNot Nothing Then Response.Close()
         End Try
     End Function
 
@@ -280,6 +284,9 @@ Friend Class FPRPCDocument
             Return responseStr
         Catch ex As Exception
             Return ex.Message
+        Finally
+            If RequestStream IsNot Nothing Then RequestStream.Close()
+            If Response IsNot Nothing Then Response.Close()
         End Try
     End Function
 
@@ -382,7 +389,7 @@ Friend Class MetadataValueCollection
         Dim UnicodeValue As String
         While UnicodeIndex >= 0
             UnicodeValue = "&H" & ColumnName.Substring(UnicodeIndex + 2, 4)
-            ColumnName = ColumnName.Substring(0, UnicodeIndex) & Chr(CInt(UnicodeValue)) & ColumnName.Substring(UnicodeIndex + 7)
+            ColumnName = ColumnName.Substring(0, UnicodeIndex) & ChrW(CInt(UnicodeValue)) & ColumnName.Substring(UnicodeIndex + 7)
 
             ' The search resumes after the inserted character, so a decoded character is not
             ' scanned again.
