@@ -80,7 +80,7 @@ ErrLabel:   Log_Error(Name, System.Reflection.MethodBase.GetCurrentMethod.Name, 
                     strStatus = Err.Description
                     Err.Clear()
                 Else
-                    SProles.AddUser(AstrUserLogin.Trim, "", AstrUserLogin.Trim, "")
+                    SProles.AddUser(AstrUserLogin.Trim, strEmail, CStr(IIf(AstrDisplayName.Trim = "", AstrUserLogin.Trim, AstrDisplayName)), AstrDescription)
                     If Err.Number <> 0 Then
                         strStatus = Err.Description
                         Err.Clear()
@@ -179,21 +179,21 @@ ErrLabel:
 
             ' Names not listed below add no right.
             If strItem = "Manage List Permissions" Then
-                ASPRights += SPRights.ManageListPermissions
+                ASPRights = ASPRights Or SPRights.ManageListPermissions
             ElseIf strItem = "Manage Lists" Then
-                ASPRights += SPRights.ManageLists
+                ASPRights = ASPRights Or SPRights.ManageLists
             ElseIf strItem = "Cancel Check-Out" Then
-                ASPRights += SPRights.CancelCheckout
+                ASPRights = ASPRights Or SPRights.CancelCheckout
             ElseIf strItem = "AddListItems" Then
-                ASPRights += SPRights.AddListItems
+                ASPRights = ASPRights Or SPRights.AddListItems
             ElseIf strItem = "EditListItems" Then
-                ASPRights += SPRights.EditListItems
+                ASPRights = ASPRights Or SPRights.EditListItems
             ElseIf strItem = "DeleteListItems" Then
-                ASPRights += SPRights.DeleteListItems
+                ASPRights = ASPRights Or SPRights.DeleteListItems
             ElseIf strItem = "View Items" OrElse strItem = "View List Items" Then
-                ASPRights += SPRights.ViewListItems
+                ASPRights = ASPRights Or SPRights.ViewListItems
             ElseIf strItem = "Manage Personal Views" Then
-                ASPRights += SPRights.ManagePersonalViews
+                ASPRights = ASPRights Or SPRights.ManagePersonalViews
             End If
         Next
         ASPUser = Me._SPWeb.Users(AstrUserName.Trim)
