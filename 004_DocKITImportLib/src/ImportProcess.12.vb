@@ -67,6 +67,7 @@ Partial Public Class ImportProcess
                 Loop
             End If
         End If
+        If ObjRs.State = adStateOpen Then ObjRs.Close()
         ObjRs = Nothing
         Exit Sub
 ErrHandler:
@@ -161,6 +162,7 @@ ErrHandler:
             End If
         Next
 NextContinue:
+        If ObjRs.State = adStateOpen Then ObjRs.Close()
         ObjRs = Nothing
         Exit Sub
 ErrHandler:
@@ -213,8 +215,8 @@ ErrHandler:
 
         Dim objUser As Microsoft.SharePoint.Portal.Security.User
         For Each objPermission In objPermissionCol
-            objUser = CType(objPermission.Member, Microsoft.SharePoint.Portal.Security.User)
-            If IsSame(objUser.LoginName.ToString.Trim, strUserName.Trim) Then
+            objUser = TryCast(objPermission.Member, Microsoft.SharePoint.Portal.Security.User)
+            If objUser IsNot Nothing AndAlso IsSame(objUser.LoginName.ToString.Trim, strUserName.Trim) Then
                 strRights = objPermission.PortalMask.ToString
                 Exit For
             End If
