@@ -119,7 +119,7 @@ Partial Public Class ImportProcess
                 Fname = strFileName.Substring(0, dotIndex)
                 ext = strFileName.Substring(dotIndex)
                 ' The extension is kept whole and only the part before the last dot is shortened.
-                Return GetTruncatedName(Fname, maxFileNameLength - ext.Length + 1) & ext
+                Return GetTruncatedName(Fname, maxFileNameLength - ext.Length) & ext
             End If
         End If
     End Function
@@ -384,35 +384,36 @@ ChkLibError:
                 End If
             End If
             If Bln_ApplySiteAreaPerm Then
-                ' A recordset is closed only when rows were found, so each query first closes one
-                ' left open by an earlier branch.
+                ' The earlier queries close their recordset only when rows were found, so this query
+                ' first closes one left open by an earlier branch.
                 If .state = adStateOpen Then .close()
                 .Open("select distinct username from tblsecurityinfo", objDbConn, 3, 3)
                 If .recordcount > 0 Then
                     GetSecurityCount = GetSecurityCount + .recordcount
-                    .close()
                 End If
+                .close()
             End If
         End With
         rscount = Nothing
         Exit Function
 L0:
         Log_Error(Name, System.Reflection.MethodInfo.GetCurrentMethod.Name, Err.Erl, Err.Number, Err.Description)
+        If rscount IsNot Nothing AndAlso rscount.state = adStateOpen Then rscount.close()
     End Function
     ''' <summary>
     ''' Sets the Displayname for moss users
     ''' </summary>
     Private Sub SetDisplayName()
 
+        Dim oSPSite As SPSite = Nothing
+        Dim TopDBConn As SqlConnection = Nothing
+        Dim iUpdCmd As SqlCommand = Nothing
         Try
             Dim sWebUrl As Object
             Dim strempUrl As String
             Dim iCnt As Integer
             Dim TopologyMgr As TopologyManager
             Dim oPortalSite As PortalSite
-            Dim oSPSite As SPSite
-            Dim TopDBConn As SqlConnection
-            Dim iUpdCmd As SqlCommand
             Dim adminContentSiteId As Guid
             Dim strAMTopDBName As String
             sWebUrl = Split(Str_SiteUrl, "/")
@@ -452,6 +453,9 @@ L0:
             iUpdCmd = Nothing
         Catch ex As Exception
             Log_Error(Name, System.Reflection.MethodInfo.GetCurrentMethod.Name, Err.Erl, Err.Number, ex.ToString)
+            If iUpdCmd IsNot Nothing Then iUpdCmd.Dispose()
+            If TopDBConn IsNot Nothing Then TopDBConn.Dispose()
+            If oSPSite IsNot Nothing Then oSPSite.Dispose()
         End Try
 
     End Sub
