@@ -71,7 +71,7 @@ Partial Public Class ImportProcess
 10:             AddChoice(LobjFldChoice, LStrChoices)
 
 11:             AObjValue = AObjValue.ToString.Replace(LStrMCSep, ";")
-12:             Dim LStrTempValueString As String = CStr(IIf(AObjValue.ToString.Trim.EndsWith(";"), Mid(AObjValue.ToString.Trim, 1, AObjValue.ToString.Trim.Length - 1), AObjValue.ToString.Trim))
+12:             Dim LStrTempValueString As String = CStr(IIf(AObjValue.ToString.Trim.EndsWith(";"), Mid(AObjValue.ToString.Trim, 1, Math.Max(0, AObjValue.ToString.Trim.Length - 1)), AObjValue.ToString.Trim))
 13:             AObjValue = ";#" & (LStrTempValueString).Replace(";", ";#") & ";#"
 14:             LStrChoices = Nothing
 15:             LobjFldChoice = Nothing
