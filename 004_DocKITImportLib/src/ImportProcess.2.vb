@@ -127,6 +127,7 @@ Partial Public Class ImportProcess
                 Else
                     AStreamWriter.Write("     <a href='#Lib" & ListIntCount & "'>" & dl.Name & "</a><Br/>")
                 End If
+                ListIntCount += 1
             Next
             AStreamWriter.WriteLine("    </TD>")
         End If
