@@ -26,6 +26,7 @@ Partial Public Class ImportProcess
         On Error GoTo ErrFunction
         Dim StrFileName As String
         Dim rsSecur
+        Dim blnEof As Boolean = True
         AStreamWriter.WriteLine("  <TABLE border='2' cellpadding='2'>")
         ' When permissions were not applied, no database read happens and only a note is written.
         If Bln_ApplySiteAreaPerm = False Then
@@ -39,7 +40,8 @@ Partial Public Class ImportProcess
             rsSecur.open("select * from tblActivityLog where strFlag='Site Security'", objDbConn, 0, 1)
             ' Header and link rows are written only if at least one entry exists; otherwise the
             ' table stays empty.
-            If Not rsSecur.eof Then
+            blnEof = rsSecur.eof
+            If Not blnEof Then
                 ' Only the file name is kept, so the link is relative and the detail report must
                 ' sit beside this one. For example, "C:\Out\Sec.htm" gives "Sec.htm"; with no
                 ' backslash, LastIndexOf returns -1 and the whole string is used.
@@ -48,13 +50,15 @@ Partial Public Class ImportProcess
                 AStreamWriter.WriteLine("   <TR BGcolor='#C0C0C0'>")
                 AStreamWriter.WriteLine("    <TH width='30%'>User/Group Name</TH><TH Width='70%'>Remarks</TH>")
                 AStreamWriter.WriteLine("   </TR>")
-                While Not rsSecur.eof
+                While Not blnEof
                     AStreamWriter.WriteLine("   <TR><font size='2pt'>")
                     AStreamWriter.WriteLine("    <TD>" & rsSecur.fields("strSource").value & "</TD>")
                     AStreamWriter.WriteLine("    <TD>" & rsSecur.fields("strStatus").value & "</TD>")
                     AStreamWriter.WriteLine("   </TR>")
 
                     rsSecur.movenext()
+                    blnEof = True
+                    blnEof = rsSecur.eof
                 End While
             End If
             rsSecur.Close()
@@ -77,6 +81,7 @@ ErrFunction:
         On Error GoTo ErrFunction
         Dim rsSecur
         Dim strFileName As String
+        Dim blnEof As Boolean = True
         AStreamWriter.WriteLine("  <TABLE border='2' cellpadding='2' bordercolor='#B9B9B9'>")
         If Bln_ApplySiteAreaPerm = False Then
             AStreamWriter.WriteLine("   <TR><TH ColSpan='2'>Area Security:</TH></TR>")
@@ -85,13 +90,14 @@ ErrFunction:
             strFileName = LogDetailSiteSecurity()
             rsSecur = CreateObject("Adodb.Recordset")
             rsSecur.open("select * from tblActivityLog where strFlag='Area Security'", objDbConn, 0, 1)
-            If Not rsSecur.eof Then
+            blnEof = rsSecur.eof
+            If Not blnEof Then
                 AStreamWriter.WriteLine("  <TABLE border='2' cellpadding='2' bordercolor='#B9B9B9'>")
                 AStreamWriter.WriteLine("   <TR><TH ColSpan='2'>Security: &nbsp;&nbsp;&nbsp;&nbsp;&nbsp; <Font Style='Font-Weight:Normal'><a href='" & strFileName.Substring(strFileName.LastIndexOf("\") + 1) & "' target='AreaSecurity'> Click here</a> for a detailed security settings report.</Font></TH></TR>")
                 AStreamWriter.WriteLine("   <TR bgcolor='#C0C0C0'>")
                 AStreamWriter.WriteLine("    <TH Width='30%'>User/Group Name</TH><TH Width='70%'>Remarks</TH>")
                 AStreamWriter.WriteLine("   </TR>")
-                While Not rsSecur.eof
+                While Not blnEof
 
                     AStreamWriter.WriteLine("   <TR>")
                     AStreamWriter.WriteLine("    <TD>" & rsSecur.fields("strDest").value & "</TD>")
@@ -100,8 +106,12 @@ ErrFunction:
 
 
                     rsSecur.movenext()
+                    blnEof = True
+                    blnEof = rsSecur.eof
                 End While
+                AStreamWriter.WriteLine("  </TABLE>")
             End If
+            rsSecur.Close()
             rsSecur = Nothing
         End If
 
