@@ -101,7 +101,7 @@ Partial Public Class ImportProcess
                             AStreamWriter.WriteLine("      <TR Bgcolor='LightGrey'>")
                             AStreamWriter.WriteLine("       <TH width='30%'>User/Group Name</TH><TH width='70%'>Remarks</TH>")
                             AStreamWriter.WriteLine("      </TR>")
-                            While Not objRecordSet.eof
+                            While objRecordSet.State = adStateOpen AndAlso Not objRecordSet.eof
                                 AStreamWriter.WriteLine("      <TR>")
                                 AStreamWriter.WriteLine("       <TD>" & objRecordSet.fields("strDest").value & "</TD>")
                                 AStreamWriter.WriteLine("       <TD>" & objRecordSet.fields("strStatus").value & "</TD>")
