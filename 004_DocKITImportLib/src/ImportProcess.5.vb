@@ -101,7 +101,7 @@ Partial Public Class ImportProcess
             .Open(StrSql, objDbConn, 3, 3)
             ' On an empty result no table is written, but the area or site sub-details are still
             ' added.
-            If Not .eof Then
+            If .state = adStateOpen AndAlso Not .eof Then
                 'create a table for site related info
                 WriteLine.WriteLine("<TABLE border='2' cellpadding='2' bordercolor='SILVER' width='100%'>")
 
@@ -248,6 +248,7 @@ Partial Public Class ImportProcess
 
                 WriteLine.WriteLine("</TABLE>")
             End If
+            If .state = adStateOpen Then .Close()
         End With
         objRecordSet = Nothing
 
