@@ -54,7 +54,7 @@ Partial Public Class ImportProcess
         'HTML write Starts Here
         StreamWriter.WriteLine("<HTML>")
         StreamWriter.WriteLine(" <HEAD>")                                'HTML Head Starts Here
-        StreamWriter.WriteLine(" <TITLEDocKIT Activity Log</TITLE>")
+        StreamWriter.WriteLine(" <TITLE>DocKIT Activity Log</TITLE>")
 
         StreamWriter.WriteLine("  <STYLE>")                              'Style Specification Starts Here
         StreamWriter.WriteLine("   BODY   {FONT-FAMILY:ARIAL;FONT-SIZE:2PT}")
@@ -69,7 +69,7 @@ Partial Public Class ImportProcess
         StreamWriter.WriteLine("  </STYLE>")                             'Style Specification Ends Here
         StreamWriter.WriteLine(" </HEAD>")                               'HTML Head Ends Here
 
-        StreamWriter.WriteLine(" </BODY>")
+        StreamWriter.WriteLine(" <BODY>")
         StreamWriter.WriteLine("  <TABLE ALIGN ='CENTER' BORDER='1' CELLPADDING ='4' CELLSPACING ='0' WIDTH ='100%' BORDERCOLOR ='SILVER'>")
         StreamWriter.WriteLine("  <CAPTION><FONT SIZE=4>" & Str_AppVer & " ACTIVITY LOG</FONT></CAPTION>")
         StreamWriter.WriteLine(" </TABLE>")
@@ -224,6 +224,7 @@ Partial Public Class ImportProcess
             StreamWriter.WriteLine("</TABLE>")
         End If
 
+        If objRs.state = adStateOpen Then objRs.close()
         objRs = Nothing
 
         StreamWriter.WriteLine("<BR/>")
@@ -251,6 +252,7 @@ Err_Handler:
         ' The internal name and the library title are logged as context for the failure.
         Call Log_Error(Name, System.Reflection.MethodBase.GetCurrentMethod.Name, Err.Erl, Err.Number, Err.Description, AStrLibInternalNam & ", " & _
                 StrTempMessage)
+        If StreamWriter IsNot Nothing Then StreamWriter.Close()
         LogDetailLibrarySecurity = ""
 
     End Function
@@ -303,6 +305,7 @@ Err_Handler:
                 rsTest.movenext
             End While
             AStreamWriter.WriteLine("</TABLE>")
+            rsTest.close()
 
         End If
 
@@ -330,7 +333,7 @@ Err_Handler:
         On Error GoTo Err_Handler
 
 
-        AStreamWriter.WriteLine("<TABLE border='2' cellpadding='2' bordercolor='#B9B9B9' width='100%' ")
+        AStreamWriter.WriteLine("<TABLE border='2' cellpadding='2' bordercolor='#B9B9B9' width='100%'>")
         AStreamWriter.WriteLine("<TR>")
         AStreamWriter.WriteLine("<TD width='100%' bgcolor='#C0C0C0'><b>Security: </b></TD>")
         AStreamWriter.WriteLine("</TR>")
@@ -341,7 +344,7 @@ Err_Handler:
         ' When site permissions were not applied, only a notice is written and tblActivityLog is
         ' not queried.
         If Bln_ApplySiteAreaPerm = False Then
-            AStreamWriter.WriteLine("<TABLE border='2' cellpadding='2' bordercolor='#B9B9B9' width='100%' ")
+            AStreamWriter.WriteLine("<TABLE border='2' cellpadding='2' bordercolor='#B9B9B9' width='100%'>")
             AStreamWriter.WriteLine("<TR>")
             AStreamWriter.WriteLine("<TD width='100%' align='left'><b><b>Site security not assigned.</b></TD>")
             AStreamWriter.WriteLine("</TR>")
@@ -377,7 +380,6 @@ Err_Handler:
                 AStreamWriter.WriteLine("</TABLE>")
 
             End If
-            AStreamWriter.WriteLine("</TABLE>")
 
             objRs = Nothing
             rsTest = Nothing
