@@ -28,14 +28,14 @@ Partial Public Class ImportProcess
 
     Private Sub LogAreaSecuritySubDet(ByRef AStreamWriter As StreamWriter)
         On Error GoTo ErrHand
-        AStreamWriter.WriteLine("<TABLE border='2' cellpadding='2' bordercolor='#B9B9B9' width='100%' ")
+        AStreamWriter.WriteLine("<TABLE border='2' cellpadding='2' bordercolor='#B9B9B9' width='100%'>")
         AStreamWriter.WriteLine("<TR>")
         AStreamWriter.WriteLine("<TD width='100%' bgcolor='#C0C0C0'><b>Security: </b></TD>")
         AStreamWriter.WriteLine("</TR>")
         AStreamWriter.WriteLine("</TABLE>")
         AStreamWriter.WriteLine("<BR/>")
         If Bln_ApplySiteAreaPerm = False Then
-            AStreamWriter.WriteLine("<TABLE border='2' cellpadding='2' bordercolor='#B9B9B9' width='100%' ")
+            AStreamWriter.WriteLine("<TABLE border='2' cellpadding='2' bordercolor='#B9B9B9' width='100%'>")
             AStreamWriter.WriteLine("<TR>")
             AStreamWriter.WriteLine("<TD width='100%' align='left'><b><b>Area security not assigned.</b></TD>")
             AStreamWriter.WriteLine("</TR>")
@@ -50,7 +50,7 @@ Partial Public Class ImportProcess
                 .open("select * from tblActivityLog where trim(strFlag)='Area Security'", objDbConn, 3, 3)
 
                 If Not .EOF Then
-                    AStreamWriter.WriteLine("<TABLE border='2' cellpadding='2' bordercolor='#B9B9B9' width='100%' ")
+                    AStreamWriter.WriteLine("<TABLE border='2' cellpadding='2' bordercolor='#B9B9B9' width='100%'>")
                     AStreamWriter.WriteLine("<TR>")
                     AStreamWriter.WriteLine("<TH width='30%'>User/Group Name</TH>")
                     AStreamWriter.WriteLine("<TH width='40%'>Remarks</TH>")
@@ -66,7 +66,7 @@ Partial Public Class ImportProcess
 
                     AStreamWriter.WriteLine("</TABLE>")
                 End If
-                AStreamWriter.WriteLine("</TABLE>")
+                .close()
             End With
             Rs = Nothing
         End If
@@ -200,7 +200,8 @@ ErrHand:
 
         LogError("<IMPORT START>")
         objDbConn = OpenConnection(Str_DbName)
-4:      _SPWeb = New SPSite(Str_SiteUrl).OpenWeb
+        Dim objSite As SPSite = New SPSite(Str_SiteUrl)
+4:      _SPWeb = objSite.OpenWeb
         If (Bln_IsSchExe = False) Then
             ' The window is made on this thread before the worker starts, so the worker's updates
             ' (and its Close) go through Invoke and reach it inside ShowDialog.
@@ -213,6 +214,7 @@ ErrHand:
 10:         thdImport = Nothing
 11:         _SPWeb.Close()
 12:         _SPWeb = Nothing
+            objSite.Dispose()
             frmImporting.DefInstance.Close()
 13:         frmImporting.DefInstance = Nothing
             objDbConn.Close : objDbConn = Nothing
@@ -221,7 +223,9 @@ ErrHand:
 15:         Application.DoEvents()
             SaveImportStatus()
             objDbConn.Close : objDbConn = Nothing
+            _SPWeb.Close()
 26:         _SPWeb = Nothing
+            objSite.Dispose()
         End If
         Exit Sub
 
