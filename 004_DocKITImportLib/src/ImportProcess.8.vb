@@ -163,6 +163,7 @@ ErrorHandler:
         While lCount < objRs.RecordCount
             StrCols = ""
             StrVals = ""
+            IsNullValue = False
             lCount = lCount + 1
 
             With objRs
@@ -170,7 +171,6 @@ ErrorHandler:
                     If Not (IsDBNull(.Fields(Count).value)) Then
 
                         StrColVal = .Fields(Count).value.ToString()
-                        IsNullValue = False
                         If Count = 0 Then
                             If StrColVal.Trim() = "" Then IsNullValue = True Else IsNullValue = False
                             If InStr(1, StrColVal, "'") Then
@@ -273,6 +273,7 @@ ErrorHandler:
 
 ErrorHandler:
         Log_Error(Name, System.Reflection.MethodInfo.GetCurrentMethod.Name, Err.Erl, Err.Number, Err.Description, "")
+        WriteTo_DataBaseForMetaData = False
         Exit Function
     End Function
 
