@@ -106,6 +106,7 @@ Partial Public Class ImportProcess
 
             Lookupfield = objList.Fields(SPOptValues.DefaultFormula.ToString.Trim)
             para.LookupField = Lookupfield.InternalName
+            para.Update()
 
             SPOptValues = Nothing
             objList = Nothing
@@ -136,6 +137,7 @@ Partial Public Class ImportProcess
                     oFldUser.LookupField = "EMail"
 
             End Select
+            oFldUser.Update()
 
 
             SPOptValues = Nothing
@@ -302,10 +304,8 @@ Err_GoTo:
 320:                If Not IsNothing(AOptvalues.DisplayFormat) Then .DisplayFormat = AOptvalues.DisplayFormat
                     If Not IsNothing(AOptvalues.DefaultValue) Then
 330:                    If AOptvalues.CalculatedValue Then
-                            ' A calculated default is set only when the text parses as a date.
-                            If IsDate(AOptvalues.DefaultValue) Then
-340:                            .DefaultFormula = CDate(AOptvalues.DefaultValue)
-                            End If
+                            ' A calculated default is set as the formula text given.
+340:                        .DefaultFormula = AOptvalues.DefaultValue
 
                         ElseIf AOptvalues.DefaultValue <> "" Then
                             If IsDate(AOptvalues.DefaultValue) Then
