@@ -81,40 +81,40 @@ Err_:
         End If
 
         ArrPermissions = Split(AStrPermission, ",")
-        ' Rights are summed as bit flags, e.g. "ViewArea, ViewPages" gives 1 + 64 = 65.
+        ' Rights are combined as bit flags, e.g. "ViewArea, ViewPages" gives 1 Or 64 = 65.
         For I = 0 To UBound(ArrPermissions)
             StrAreaRight = Trim(ArrPermissions(I).ToString())
             Select Case StrAreaRight
                 Case "ViewArea"
-                    IntPermission += 1
+                    IntPermission = IntPermission Or 1
                 Case "ViewPages"
-                    IntPermission += 64
+                    IntPermission = IntPermission Or 64
                 Case "AddItems", "AddListItems"
-                    IntPermission += 2
+                    IntPermission = IntPermission Or 2
                 Case "EditItems", "EditListItems"
-                    IntPermission += 4
+                    IntPermission = IntPermission Or 4
                 Case "DeleteItems", "DeleteListItems"
-                    IntPermission += 8
+                    IntPermission = IntPermission Or 8
                 Case "ManagePersonalViews"
-                    IntPermission += 32
+                    IntPermission = IntPermission Or 32
                 Case "Add/Remove PersonalWebParts"
-                    IntPermission += 1024
+                    IntPermission = IntPermission Or 1024
                 Case "UpdatePersonalWebParts"
-                    IntPermission += 2048
+                    IntPermission = IntPermission Or 2048
                 Case "CancelCheck-Out"
-                    IntPermission += 16
+                    IntPermission = IntPermission Or 16
                 Case "AddandCustomizePages"
-                    IntPermission += 128
+                    IntPermission = IntPermission Or 128
                 Case "CreateArea"
-                    IntPermission += 4096
+                    IntPermission = IntPermission Or 4096
                 Case "ManageArea"
-                    IntPermission += 8192
+                    IntPermission = IntPermission Or 8192
                 Case "ManageAreaPermissions"
-                    IntPermission += 16384
+                    IntPermission = IntPermission Or 16384
                 Case "ApplyStyleSheets"
-                    IntPermission += 256
+                    IntPermission = IntPermission Or 256
                 Case "BrowseDirectories"
-                    IntPermission += 512
+                    IntPermission = IntPermission Or 512
                 ' 32767 is the sum of every flag above (1 + 2 + ... + 16384), so the loop stops
                 ' early.
                 Case "AllCategoryRights"
