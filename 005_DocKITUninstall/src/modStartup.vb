@@ -7,6 +7,7 @@ Module modStartup
     ''' Set once in Main before any other routine runs; GStrAPPPath keeps its trailing backslash.
     ''' </summary>
     Dim GStrAPPPath, GStrSchedulePath As String
+    Dim GBlnBackupPending As Boolean
 
     <STAThread()> _
     Public Sub Main()
@@ -30,7 +31,9 @@ Module modStartup
 
         CheckTasks()
 
-        ' Runs after CheckTasks even when CheckTasks reported an error and returned.
+        ' Runs after CheckTasks even when CheckTasks reported an error and returned, unless the
+        ' backup was started but not completed.
+        If GBlnBackupPending Then Exit Sub
         ClearFiles()
 
 labMainErr:
@@ -111,6 +114,7 @@ labMainErr:
             Exit Sub
 
         Else
+            GBlnBackupPending = True
             LObjFrmUninstall.LblTask.Text = "Creating backup. This may take few minutes, please wait..."
             LObjFrmUninstall.Refresh()
 
@@ -145,6 +149,7 @@ labMainErr:
             ' Copied after the connection is closed, so the backup carries the Sch_IsEnabled
             ' values just written.
             System.IO.File.Copy(GStrSchedulePath, GStrAPPPath + "DocKIT_Backup\Scheduler.bak", True)
+            GBlnBackupPending = False
 
             LObjFrmUninstall.Close()
             LObjFrmUninstall = Nothing
@@ -155,6 +160,9 @@ labMainErr:
 
 checktaskErr:
         MsgBox(Err.Description())
+        If Not LObjFrmUninstall Is Nothing Then LObjFrmUninstall.Close()
+        If Not LObjMainRs Is Nothing AndAlso LObjMainRs.State <> 0 Then LObjMainRs.Close()
+        If Not LObjMainCon Is Nothing AndAlso LObjMainCon.State <> 0 Then LObjMainCon.Close()
     End Sub
     Public Sub ClearDirectories()
 
