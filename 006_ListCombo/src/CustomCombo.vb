@@ -82,8 +82,8 @@ LocalError:
 				End If
 			Else
 				' With several entries, an entry is ticked when its trimmed text appears in the
-				' line followed or preceded by ", ".
-				If strItem.Trim.IndexOf(", " & lstDown.Items(i).Text.Trim) >= 0 Or strItem.Trim.IndexOf(lstDown.Items(i).Text.Trim & ", ") >= 0 Then
+				' line as a whole entry between ", " separators.
+				If (", " & strItem.Trim & ", ").IndexOf(", " & lstDown.Items(i).Text.Trim & ", ") >= 0 Then
 					lstDown.Items(i).Checked = True
 					blnFlag = True
 				End If
@@ -136,6 +136,9 @@ LocalError:
 		If objFso.FileExists(strFileName) Then
 			intFileNo = FreeFile()
 			FileOpen(intFileNo, strFileName, OpenMode.Append)
+		Else
+			intFileNo = FreeFile()
+			FileOpen(intFileNo, strFileName, OpenMode.Output)
 		End If
 		PrintLine(intFileNo, Now & "   -   " & strText)
 		FileClose(intFileNo)
