@@ -94,7 +94,7 @@ ErrHandler:
         Exit Sub
 ErrHandler:
         Log_Error(Name, System.Reflection.MethodBase.GetCurrentMethod.Name, Err.Erl, Err.Number, Err.Description, AStr_DBName)
-        If Not objConnClient Is Nothing AndAlso objConnClient.State <> 0 Then objConnClient.Close()
+        If Not objConnClient Is Nothing AndAlso objConnClient.State <> ADODB.ObjectStateEnum.adStateClosed Then objConnClient.Close()
         objConnClient = Nothing
     End Sub
 

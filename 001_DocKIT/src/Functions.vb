@@ -391,8 +391,8 @@ Err_Handler:
         Log_Error(Name, System.Reflection.MethodInfo.GetCurrentMethod.Name, Err.Erl, Err.Number, Err.Description)
         If Not webSite Is Nothing Then webSite.Close()
         If Not colSiteInfo Is Nothing Then colSiteInfo.Dispose()
-        If Not oRS Is Nothing AndAlso oRS.State <> 0 Then oRS.Close()
-        If Not cncnew Is Nothing AndAlso cncnew.State <> 0 Then cncnew.Close()
+        If Not oRS Is Nothing AndAlso oRS.State <> ADODB.ObjectStateEnum.adStateClosed Then oRS.Close()
+        If Not cncnew Is Nothing AndAlso cncnew.State <> ADODB.ObjectStateEnum.adStateClosed Then cncnew.Close()
     End Sub
 #End Region
 

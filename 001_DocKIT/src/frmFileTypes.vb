@@ -101,7 +101,7 @@ L0:
             Log_Error(Me.Name, System.Reflection.MethodBase.GetCurrentMethod().Name, Err.Erl, Err.Number, Err.Description, "")
         Finally
             If Not IsNothing(rs) Then
-                If rs.EditMode <> 0 Then rs.CancelUpdate()
+                If rs.EditMode <> ADODB.EditModeEnum.adEditNone Then rs.CancelUpdate()
                 rs.Close()
                 rs = Nothing
             End If

@@ -84,9 +84,9 @@ L0:
 L0:
         Dim lstrerr As String = Err.Erl
         Log_Error(Me.Name, System.Reflection.MethodInfo.GetCurrentMethod.Name, lstrerr, Err.Number, Err.Description, "")
-        If lRs IsNot Nothing AndAlso lRs.State <> 0 Then lRs.Close()
+        If lRs IsNot Nothing AndAlso lRs.State <> ADODB.ObjectStateEnum.adStateClosed Then lRs.Close()
         lRs = Nothing
-        If lCn IsNot Nothing AndAlso lCn.State <> 0 Then lCn.Close()
+        If lCn IsNot Nothing AndAlso lCn.State <> ADODB.ObjectStateEnum.adStateClosed Then lCn.Close()
         lCn = Nothing
     End Sub
 
