@@ -967,7 +967,7 @@ ErrHandler:
         Dim gae As SPGlobalAdmin
         Dim WMIObj As ManagementObject
         Dim spLCID As SPLanguage
-        Dim opType As System.Version
+        Dim WinVersion As System.Version
         Dim findPack As SelectQuery
         Dim WMISearch As ManagementObjectSearcher
         On Error Resume Next
@@ -979,12 +979,12 @@ ErrHandler:
             PrintLine(FileNum, vbTab & vbTab & vbTab & "-".PadRight(Len("Document Import Kit for SharePoint 2003 (DocKIT) v" & Str_AppVer), "-"c))
             PrintLine(FileNum, "System Information")
             PrintLine(FileNum, "----------------------------")
-            opType = Environment.OSVersion.Version
+            WinVersion = Environment.OSVersion.Version
             findPack = New SelectQuery("Win32_OperatingSystem")
             WMISearch = New ManagementObjectSearcher(findPack)
             WMIObj = New ManagementObject
-            PrintLine(FileNum, "OS Version = " & opType.Major.ToString & "." & opType.Minor.ToString & "." & opType.Revision)
-            PrintLine(FileNum, "OS Build No. = " & opType.Build.ToString)
+            PrintLine(FileNum, "OS Version = " & WinVersion.Major.ToString & "." & WinVersion.Minor.ToString & "." & WinVersion.Revision)
+            PrintLine(FileNum, "OS Build No. = " & WinVersion.Build.ToString)
             PrintLine(FileNum, "Platform = " & System.Environment.OSVersion.Platform.ToString)
             For Each WMIObj In WMISearch.Get
                 PrintLine(FileNum, "Win Service Pack = " & WMIObj("ServicePackMajorVersion").ToString())

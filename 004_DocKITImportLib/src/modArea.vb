@@ -20,7 +20,7 @@ Module modArea
         On Error GoTo Err_
         Dim ObjGlobAdmin As SPGlobalAdmin
         Dim ObjVirtualServer As SPVirtualServer
-        Dim PbjTopologySites As PortalSite
+        Dim ObjTopologySite As PortalSite
         Dim ObjPortalSite As PortalSite
         Dim ObjTpManager As TopologyManager
         Dim ObjUri As New Uri(AStr_Url)
@@ -30,16 +30,16 @@ Module modArea
         ObjVirtualServer = ObjGlobAdmin.OpenVirtualServer(ObjUri)
         ObjTpManager = New TopologyManager()
 
-        For Each PbjTopologySites In ObjTpManager.PortalSites
-            GuiID = PbjTopologySites.VirtualServer.ID
+        For Each ObjTopologySite In ObjTpManager.PortalSites
+            GuiID = ObjTopologySite.VirtualServer.ID
             If GuiID.Equals(ObjVirtualServer.VirtualServerId) Then
-                ObjPortalSite = PbjTopologySites
+                ObjPortalSite = ObjTopologySite
                 Exit For
             Else
-                GuiID = PbjTopologySites.ID
+                GuiID = ObjTopologySite.ID
             End If
             If GuiID.Equals(ObjVirtualServer.VirtualServerId) Then
-                ObjPortalSite = PbjTopologySites
+                ObjPortalSite = ObjTopologySite
                 Exit For
             End If
         Next

@@ -35,10 +35,10 @@ Err_:
     ''' </summary>
     Public Function OpenRecordSet(ByVal AStrQuery As String, ByVal AObjCn As Object, Optional ByVal AECursorType As CursorTypeEnum = CursorTypeEnum.adOpenDynamic, Optional ByVal AELockType As LockTypeEnum = LockTypeEnum.adLockPessimistic, Optional ByVal AblnUseClient As Boolean = False) As Object
         On Error GoTo Err_
-        Dim PbjRs As Object
+        Dim ObjRs As Object
 
-        PbjRs = CreateObject("ADODB.Recordset")
-        With PbjRs
+        ObjRs = CreateObject("ADODB.Recordset")
+        With ObjRs
             ' Cursor and lock settings are applied before Open, because ADO reads them when the
             ' recordset opens.
             .LockType = AELockType
@@ -49,11 +49,11 @@ Err_:
             .ActiveConnection = AObjCn
             .Open(AStrQuery)
         End With
-        OpenRecordSet = PbjRs
+        OpenRecordSet = ObjRs
         Exit Function
 Err_:
         MsgBox(Err.Description)
-        PbjRs = Nothing
+        ObjRs = Nothing
         OpenRecordSet = Nothing
     End Function
 
