@@ -239,11 +239,7 @@ ErrHandler:
         Resume CloseRsFail
 CloseRsFail:
         On Error Resume Next
-        If Not LObjRs Is Nothing Then
-            LObjRs.CancelUpdate()
-            LObjRs.Close()
-        End If
-        LObjRs = Nothing
+        CloseRecordSet(LObjRs)
         Return False
     End Function
 

@@ -91,13 +91,7 @@ ErrHandler:
         Return True
 ErrHandler:
         Log_Error(Name, System.Reflection.MethodBase.GetCurrentMethod.Name, Err.Erl, Err.Number, Err.Description, "")
-        If Not ObjRst Is Nothing Then
-            If (ObjRst.State And ADODB.ObjectStateEnum.adStateOpen) = ADODB.ObjectStateEnum.adStateOpen Then
-                If ObjRst.EditMode <> ADODB.EditModeEnum.adEditNone Then ObjRst.CancelUpdate()
-                ObjRst.Close()
-            End If
-            ObjRst = Nothing
-        End If
+        CloseRecordSet(ObjRst)
         Return False
     End Function
 
@@ -126,13 +120,7 @@ ErrHandler:
         Return True
 ErrHandler:
         Log_Error(Name, System.Reflection.MethodBase.GetCurrentMethod.Name, Err.Erl, Err.Number, Err.Description, "")
-        If Not ObjRst Is Nothing Then
-            If (ObjRst.State And ADODB.ObjectStateEnum.adStateOpen) = ADODB.ObjectStateEnum.adStateOpen Then
-                If ObjRst.EditMode <> ADODB.EditModeEnum.adEditNone Then ObjRst.CancelUpdate()
-                ObjRst.Close()
-            End If
-            ObjRst = Nothing
-        End If
+        CloseRecordSet(ObjRst)
         Return False
     End Function
 

@@ -35,6 +35,19 @@ ErrHandler:
     End Function
 
     ''' <summary>
+    ''' Drops a pending edit or new row and closes the recordset when it is open; the reference is
+    ''' cleared either way.
+    ''' </summary>
+    Public Sub CloseRecordSet(ByRef AObjRs As Object)
+        If AObjRs Is Nothing Then Exit Sub
+        If (AObjRs.State And ADODB.ObjectStateEnum.adStateOpen) = ADODB.ObjectStateEnum.adStateOpen Then
+            If AObjRs.EditMode <> ADODB.EditModeEnum.adEditNone Then AObjRs.CancelUpdate()
+            AObjRs.Close()
+        End If
+        AObjRs = Nothing
+    End Sub
+
+    ''' <summary>
     ''' Errors are logged and reported as False, never raised. The table builders below ignore the
     ''' result, so later statements still run after one fails.
     ''' </summary>

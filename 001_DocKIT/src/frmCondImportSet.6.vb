@@ -110,13 +110,7 @@ ErrHandler:
         Return True
 ErrHandler:
         Log_Error(Me.Name, System.Reflection.MethodBase.GetCurrentMethod.Name, Err.Erl, Err.Number, Err.Description, "")
-        If Not LObjRs Is Nothing Then
-            If LObjRs.State = ADODB.ObjectStateEnum.adStateOpen Then
-                If LObjRs.EditMode <> ADODB.EditModeEnum.adEditNone Then LObjRs.CancelUpdate()
-                LObjRs.Close()
-            End If
-            LObjRs = Nothing
-        End If
+        CloseRecordSet(LObjRs)
         Return False
     End Function
 

@@ -100,11 +100,7 @@ L0:
         Catch ex As Exception
             Log_Error(Me.Name, System.Reflection.MethodBase.GetCurrentMethod().Name, Err.Erl, Err.Number, Err.Description, "")
         Finally
-            If Not IsNothing(rs) Then
-                If rs.EditMode <> ADODB.EditModeEnum.adEditNone Then rs.CancelUpdate()
-                rs.Close()
-                rs = Nothing
-            End If
+            CloseRecordSet(rs)
             cn.Close()
         End Try
         cn = Nothing
