@@ -173,10 +173,13 @@ Err:
         LstList = ObjClnweb.Lists.Item(AStrListName)
         ObjClnweb.Close()
         ObjClnweb = Nothing
+        ObjClnSite.Dispose()
         Return LstList
 
 Err:
         Log_Error(Name, System.Reflection.MethodInfo.GetCurrentMethod.Name, Err.Erl, Err.Number, Err.Description, GStrUrl & ", " & AStrListName)
+        If Not ObjClnweb Is Nothing Then ObjClnweb.Close()
+        If Not ObjClnSite Is Nothing Then ObjClnSite.Dispose()
         Return Nothing
     End Function
 

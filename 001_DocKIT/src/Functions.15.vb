@@ -97,7 +97,8 @@ Partial Module Functions
 
 18:                 For i = 1 To Header.FieldNames.Count
                         ' Find the F-column whose caption matches the header field name, ignoring
-                        ' surrounding spaces.
+                        ' surrounding spaces. A field whose caption is not in the file is skipped.
+                        AStrMDataField = ""
                         For J = 0 To ACursor_Metadata.Fields.Count - 1
                             If Not IsDBNull(ACursor_Metadata.Fields(J).value) Then
                                 If IsSame(Trim(CStr(Header.FieldNames(i))), Trim(CStr(ACursor_Metadata.Fields(J).value))) Then
@@ -106,6 +107,7 @@ Partial Module Functions
                                 End If
                             End If
                         Next
+                        If AStrMDataField = "" Then Continue For
 
 21:                     Select Case AStrMDataField
                             Case "Path"

@@ -480,11 +480,14 @@ Error_Handler:
                         'Used to check whether a root folder contains atleast one column
                         If objFields.Count > 0 Then
                             'Exit the For each when list is found and having atleast one Column for retrieving state
+                            bWebRoot = True
                             Exit For
                         End If
                         Exit For
                     End If
                 Next
+                ' A library missing from the site, or without columns, is listed like a failing one.
+                If Not bWebRoot Then StrMsg = StrMsg & "- " & vbTab & Quotes(objDistLib.Name) & vbCrLf : bAllListAvailable = False
 13:             objList = Nothing
             End If
         Next
@@ -498,8 +501,9 @@ CatchException:
         Log_Error(Name, System.Reflection.MethodBase.GetCurrentMethod.Name, Err.Erl, Err.Number, Err.Description, "")
         ' The library being checked when the error occurred is added to the message, and Resume
         ' Next carries on with the next statement. This way every failing library is listed before
-        ' the message is shown.
-        StrMsg = StrMsg & "- " & vbTab & Quotes(objDistLib.Name) & vbCrLf
+        ' the message is shown. An error before the first library (the site cannot be opened) names
+        ' none, and the check for the web reports it.
+        If Not IsNothing(objDistLib) Then StrMsg = StrMsg & "- " & vbTab & Quotes(objDistLib.Name) & vbCrLf
         bWebRoot = True
         bAllListAvailable = False
         Resume Next

@@ -79,13 +79,13 @@ ErrHandler:
         If chkCreationDate.Checked = True Then
             LObjRs("CreatedDateLastImport").Value = chkCreaLstImp.Checked
             If chkCreaSince.Checked = True Then
-                ' Values are converted to UTC before the date part is taken. In a zone ahead of
-                ' UTC, a local time shortly after midnight is stored as the previous day.
-                LObjRs("CreatedDateSince").Value = dtpSince.Value.ToUniversalTime.Date
+                ' The picked local date is stored, as the import compares it with the files'
+                ' local times.
+                LObjRs("CreatedDateSince").Value = dtpSince.Value.Date
             End If
             If chkCreaDateRange.Checked = True Then
-60:             LObjRs("CreatedDateRangeMin").Value = dtpCreaFrom.Value.ToUniversalTime.Date
-61:             LObjRs("CreatedDateRangeMax").Value = dtpCreaTo.Value.ToUniversalTime.Date
+60:             LObjRs("CreatedDateRangeMin").Value = dtpCreaFrom.Value.Date
+61:             LObjRs("CreatedDateRangeMax").Value = dtpCreaTo.Value.Date
             End If
             ' IsAnd is written only when both the created and the modified date rules are on,
             ' since it joins the two.
@@ -99,8 +99,8 @@ ErrHandler:
             LObjRs("ModifiedDateLastWeek").Value = chkModWeek.Checked
             LObjRs("ModifiedDateLastMonth").Value = chkModMonth.Checked
             If chkModDateRange.Checked = True Then
-                LObjRs("ModifiedDateRangeMin").Value = dtModFrom.Value.ToUniversalTime.Date
-                LObjRs("ModifiedDateRangeMax").Value = dtModTo.Value.ToUniversalTime.Date
+                LObjRs("ModifiedDateRangeMin").Value = dtModFrom.Value.Date
+                LObjRs("ModifiedDateRangeMax").Value = dtModTo.Value.Date
             End If
         End If
 13:     LObjRs.Update()

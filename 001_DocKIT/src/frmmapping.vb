@@ -331,9 +331,12 @@ L0:
         Exit Sub
 L0:
         Call Log_Error(Me.Name, System.Reflection.MethodInfo.GetCurrentMethod.Name, CStr(Erl), CStr(Err.Number), Err.Description, "")
-        ' Resume Next continues with the statement after the failing one, so the remaining rows,
-        ' the saved flags and the OK result still run after a logged error.
-        Resume Next
+        ' An error stops the save: the saved flags and the OK result are left unset.
+        CloseRecordSet(rsLib)
+        CloseRecordSet(rsSiteGroup)
+        If Not IsNothing(strConnection) AndAlso strConnection.State = ADODB.ObjectStateEnum.adStateOpen Then strConnection.Close()
+        Cursor.Current = Cursors.Default
+        ShowMsg("Unable to save the permission mapping.", Me.Text, MessageBoxIcon.Exclamation)
 
     End Sub
 
@@ -714,6 +717,8 @@ L0:
             ' FindStringExact returns -1 when the cell text is not a role name, which leaves the
             ' combo with nothing selected.
             cbRoles.SelectedIndex = cbRoles.FindStringExact(.TextMatrix(.Row, .Col))
+            ' A new edit commits on leaving until Enter or Escape ends it.
+            cbRoles.Tag = False
             cbRoles.Visible = True
             ' Focus is needed so that leaving the combo raises cbRoles_Validated, which commits
             ' the value.
@@ -731,7 +736,12 @@ L0:
                 ' Cell values are comma-joined without spaces; "Manage Lists,View List Items" is
                 ' shown as "Manage Lists, View List Items".
                 CC.SetText(Replace(.TextMatrix(.Row, .Col), ",", ", "))
+            Else
+                ' An empty cell clears the previous cell's text and ticks.
+                CC.SetText("")
             End If
+            ' A new edit commits on leaving until Enter or Escape ends it.
+            CC.Tag = False
             CC.Visible = True
             CC.Focus()
         End With

@@ -155,9 +155,11 @@ ErrHandler:
             AStrError = AStrError & " <P Class='Error'>Error in assigning metadata for &quot;" & AField.Title & "&quot; due to &quot;" & Err.Description & "&quot;</P>"
         End If
         Call Log_Error(Name, MethodBase.GetCurrentMethod.Name, Err.Erl, Err.Number, Err.Description, Document.URL & " [" & AField.Title & "], [" & AObjValue.ToString & "]")
-        ' The web is reopened from Str_SiteUrl before resuming. Execution continues at the
-        ' statement after the failing one, so the final Add still runs, possibly with the
-        ' unconverted value.
+        ' The web is closed, its site disposed and the web reopened from Str_SiteUrl before
+        ' resuming. Execution continues at the statement after the failing one, so the final Add
+        ' still runs, possibly with the unconverted value.
+        _SPWeb.Close()
+        _SPWeb.Site.Dispose()
         _SPWeb = New SPSite(Str_SiteUrl).OpenWeb
         Resume Next
 

@@ -68,9 +68,7 @@ LocalError:
 		On Error GoTo LocalError
 		txtCombo.Text = strItem
 
-		' A blank line clears the box but leaves the ticks as they were.
-		If strItem.Trim = "" Then Exit Function
-
+		' A blank line clears the box and, matching no entry below, every tick.
 		Dim blnFlag As Boolean = False
 		Dim i As Integer
 		For i = 0 To lstDown.Items.Count - 1

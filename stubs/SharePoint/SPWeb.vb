@@ -24,9 +24,15 @@ Public Class SPWeb
         End Get
     End Property
 
-    Friend ReadOnly Property Site() As XElement
+    Friend ReadOnly Property SiteElement() As XElement
         Get
             Return E.Ancestors("site").First()
+        End Get
+    End Property
+
+    Public ReadOnly Property Site() As SPSite
+        Get
+            Return New SPSite(Url)
         End Get
     End Property
 
@@ -136,7 +142,7 @@ Public Class SPWeb
     Public ReadOnly Property Users() As SPUserCollection
         Get
             Dim Ids As IEnumerable(Of String) = RolesWeb.Elements("role").Elements("member").Select(Function(M) M.@id)
-            Return New SPUserCollection(Site.@id, Site.Elements("user").Where(Function(U) Ids.Contains(U.@id)).Select(Function(U) U.@id).ToList(), RolesWeb.@id)
+            Return New SPUserCollection(SiteElement.@id, SiteElement.Elements("user").Where(Function(U) Ids.Contains(U.@id)).Select(Function(U) U.@id).ToList(), RolesWeb.@id)
         End Get
     End Property
 
@@ -148,25 +154,25 @@ Public Class SPWeb
 
     Public ReadOnly Property AllUsers() As SPUserCollection
         Get
-            Return New SPUserCollection(Site.@id, Site.Elements("user").Select(Function(U) U.@id).ToList(), RolesWeb.@id)
+            Return New SPUserCollection(SiteElement.@id, SiteElement.Elements("user").Select(Function(U) U.@id).ToList(), RolesWeb.@id)
         End Get
     End Property
 
     Public ReadOnly Property SiteGroups() As SPGroupCollection
         Get
-            Return New SPGroupCollection(Site.@id, RolesWeb.@id)
+            Return New SPGroupCollection(SiteElement.@id, RolesWeb.@id)
         End Get
     End Property
 
     Public ReadOnly Property Groups() As SPGroupCollection
         Get
-            Return New SPGroupCollection(Site.@id, RolesWeb.@id)
+            Return New SPGroupCollection(SiteElement.@id, RolesWeb.@id)
         End Get
     End Property
 
     Public ReadOnly Property CurrentUser() As SPUser
         Get
-            Return New SPUser(Store.AddUser(Site, Store.CurrentLogin(), "", Environment.UserName).@id, RolesWeb.@id)
+            Return New SPUser(Store.AddUser(SiteElement, Store.CurrentLogin(), "", Environment.UserName).@id, RolesWeb.@id)
         End Get
     End Property
 

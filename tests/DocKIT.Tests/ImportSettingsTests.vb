@@ -230,6 +230,19 @@ Public Class ImportSettingsTests
     End Sub
 
     <Fact>
+    Public Sub Metadata_LibraryMissingFromTheSite_IsReportedBeforeTheMetadataDialog()
+        Dim a As String = MakeFile("a.txt"), gone As String = "Gone" & Tag
+        GobjItems.Add(a, gone, gone)
+        OnForm(Of frmCheckIn)(Sub(f)
+                                  f.ImportMetadataOption.PerformClick()
+                                  Ctl(f, "cmdMetadata").PerformClick()
+                                  f.DialogResult = DialogResult.Cancel
+                              End Sub)
+        Run(Sub() GetType(FrmMain).GetMethod("DoTask", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Frm, New Object() {"Import"}))
+        Assert.Contains(Messages, Function(m) m.StartsWith("Unable to retrieve the column list"))
+    End Sub
+
+    <Fact>
     Public Sub MetadataRule_DuplicateColumnName_IsRefused()
         Dim a As String = MakeFile("a.txt")
         Dim csv As String = MakeCsv({"Path", "Dept", "dept"}, {a, "Sales", "Audit"})
@@ -286,7 +299,7 @@ Public Class ImportSettingsTests
     <Fact>
     Public Sub PermissionMapping_LibraryDefaults_GiveTheOwnerARight()
         Dim file As String = MakeFile("p.txt")
-        Dim rows As Integer, saved As Boolean
+        Dim rows As Integer, saved As Boolean, rights, emptied, edited As String
         OnForm(Of frmCheckIn)(Sub(f)
                                   f.optLib.PerformClick()
                                   Ctl(f, "cmdPermissions").PerformClick()
@@ -294,11 +307,28 @@ Public Class ImportSettingsTests
                               End Sub)
         OnForm(Of frmmapping)(Sub(f)
                                   rows = f.vsRights.Rows - 1
+                                  ' The rights editor: Enter ends one edit; an empty cell opens it empty, and leaving it commits.
+                                  rights = f.vsRights.TextMatrix(1, 1)
+                                  f.vsRights.Row = 1
+                                  f.vsRights.Col = 1
+                                  Press(f.vsRights, Keys.F4)
+                                  Press(f.CC, Keys.Enter)
+                                  f.vsRights.TextMatrix(1, 1) = ""
+                                  Press(f.vsRights, Keys.F4)
+                                  ' Its list opened and closed: the ticked rights become the text.
+                                  Press(f.CC, Keys.F4)
+                                  Press(f.CC, Keys.F4)
+                                  emptied = f.CC.GetText
+                                  f.CC.SetText(rights)
+                                  f.CC.GetType.GetMethod("OnValidated", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f.CC, New Object() {EventArgs.Empty})
+                                  edited = f.vsRights.TextMatrix(1, 1)
                                   f.cmdSave.PerformClick()
                                   saved = Bln_ListPermSaved
                               End Sub)
         Import(file)
         Assert.True(rows > 0)
+        Assert.Equal("", emptied)
+        Assert.Equal(rights, edited)
         Assert.True(saved)
         Dim members As New List(Of String)
         For Each perm As SPPermission In Web.Lists("Shared Documents").Permissions

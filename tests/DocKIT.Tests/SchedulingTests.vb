@@ -161,6 +161,10 @@ Public Class SchedulingTests
         Dim task As String = "Cond" & Tag
         Made.Add(task)
         Dim listed As New List(Of String)
+        ' A zone ahead of UTC, where half past midnight is the day before in UTC.
+        Environment.SetEnvironmentVariable("TZ", "Asia/Tokyo")
+        TimeZoneInfo.ClearCachedData()
+        Try
         Using New Driver().Answer("frmCondImportSet", Sub(o)
                         Dim f As frmCondImportSet = o
                         f.txtTaskName.Text = task
@@ -170,7 +174,7 @@ Public Class SchedulingTests
                         f.tabSchSet.SelectedTab = f.tabRule
                         f.chkCreationDate.Checked = True
                         f.chkCreaSince.Checked = True
-                        f.dtpSince.Value = New Date(2020, 1, 2, 12, 0, 0)
+                        f.dtpSince.Value = New Date(2020, 1, 2, 0, 30, 0)
                         f.chkLMD.Checked = True
                         f.chkModWeek.Checked = True
                         f.optOR.Checked = True
@@ -189,11 +193,15 @@ Public Class SchedulingTests
                                         End Sub)
             DoTask(frm, "Conditional Import")
         End Using
+        Finally
+            Environment.SetEnvironmentVariable("TZ", Nothing)
+            TimeZoneInfo.ClearCachedData()
+        End Try
         Assert.Contains(task, listed)
         Assert.Contains("WEDNESDAY", Scheduler().Job(task).Schedule(1).Days)
         Assert.Equal(1, Rows("Select * from tblSchMain where Sch_TaskName=" & Quotes(task) & " and Sch_IsCondSchedule=True and Sch_IsCondApplied=True"))
         Assert.Equal(1, Rows("Select * from tblSchImportDetails where Sch_TaskName=" & Quotes(task) & " and I_Path=" & Quotes(Root) & " and I_LibName='Shared Documents'"))
-        Assert.Equal(1, Rows("Select * from tblSchCondSet where Sch_TaskName=" & Quotes(task) & " and CreatedDateRule=True and ModifiedDateLastWeek=True and IsAnd=False"))
+        Assert.Equal(1, Rows("Select * from tblSchCondSet where Sch_TaskName=" & Quotes(task) & " and CreatedDateRule=True and ModifiedDateLastWeek=True and IsAnd=False and CreatedDateSince=#1/2/2020#"))
     End Sub
 
     ''' <summary>
@@ -258,15 +266,19 @@ Public Class SchedulingTests
     Public Sub ScheduleManagerListsEditsTogglesAndShowsStatusAndHistory()
         Dim task As String = "Mgr" & Tag
         Made.Add(task)
-        SaveTaskThroughDocKIT(task, Root, MetadataCsv())
-        Assert.Equal(1, Rows("Select * from tblSchMetaData where Sch_TaskName=" & Quotes(task)))
+        Dim csv As String = IO.Path.Combine(Root, "meta.csv"), a As String = IO.Path.Combine(Root, "a.txt")
+        IO.File.WriteAllText(csv, "Path,Dept,Team" & vbCrLf & a & ",Sales,Red" & vbCrLf)
+        SaveTaskThroughDocKIT(task, Root, csv)
+        Assert.Equal(2, Rows("Select * from tblSchMetaData where Sch_TaskName=" & Quotes(task)))
+        ' The metadata file loses a column before the task is edited.
+        IO.File.WriteAllText(csv, "Path,Dept" & vbCrLf & a & ",Sales" & vbCrLf)
         ' A run of the scheduler program with the task's own command: the licence refuses and the run says so.
         Dim job As Object = Scheduler().Job(task)
         Using p As Process = Process.Start(New ProcessStartInfo("mono", """" & Replace(job.ApplicationName, "\", "/") & """ " & job.Parameters) With {.UseShellExecute = False})
             p.WaitForExit(60000)
         End Using
         Dim states As New List(Of String)
-        Dim loaded As Date, status, history As String
+        Dim loaded As Date, status, history As String, metadata As New List(Of String)
         Using New Driver().Answer("frmScheduleMain", Sub(o)
                         Dim f As frmScheduleMain = o
                         SelectTask(f, task)
@@ -292,6 +304,13 @@ Public Class SchedulingTests
                                     End Sub).Answer("frmCondImportSet", Sub(o)
                                             Dim f As frmCondImportSet = o
                                             loaded = f.dtpSince.Value.Date
+                                            Dim cn As Object = OpenConnection(ThisApp.DBPath, "", False)
+                                            Dim rs As Object = OpenRecordSet("Select * from META_DATA", cn, 0, 2, False)
+                                            For i As Integer = 0 To rs.Fields.Count - 1
+                                                metadata.Add(If(IsDBNull(rs.Fields(i).Value), "", CStr(rs.Fields(i).Value)))
+                                            Next
+                                            rs.Close()
+                                            cn.Close()
                                             f.tabSchSet.SelectedTab = f.tabRule
                                             f.chkLMD.Checked = True
                                             f.chkModMonth.Checked = True
@@ -303,6 +322,8 @@ Public Class SchedulingTests
         Assert.Equal(task & ": Initializing...", status)
         Assert.Equal(task & ": Incomplete, Evaluation period expired.", history)
         Assert.Equal(New Date(2020, 1, 1), loaded)
+        ' Reloaded from the file: the path and Dept; Team, no longer in the file, is left empty.
+        Assert.Equal(New List(Of String) From {a, "Sales", ""}, metadata)
         Assert.Equal(1, Rows("Select * from tblSchCondSet where Sch_TaskName=" & Quotes(task) & " and CreatedDateRule=True and ModifiedDateLastMonth=True"))
     End Sub
 
